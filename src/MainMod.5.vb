@@ -1,0 +1,414 @@
+Option Strict Off
+Option Explicit On
+Imports VB = Microsoft.VisualBasic
+Imports Microsoft.VisualBasic.Compatibility
+Partial Module MainMod
+
+    ''' <summary>
+    ''' Writes two header rows: station numbers, then X positions, one column per station from ix1
+    ''' to ix2. Every value must format no wider than its format string, because Space raises an
+    ''' error on a negative count.
+    ''' </summary>
+    Sub WriteStations(ByVal ifid As Short, ByVal MarginStr As String, ByVal ix1 As Short, ByVal ix2 As Short, ByVal StaFmt As String, ByVal ga As String, ByVal gb As String, ByVal bFtIn8ths As Boolean, ByVal Fmt As String)
+
+        Dim bPos As Boolean
+        Dim Decimal_Renamed As Short
+        Dim num As Short
+        Dim den As Short
+        Dim s As String
+        Dim sPos As String
+        Dim sNeg As String
+        Dim i As Short
+        Dim val As String
+
+        Print(ifid, MarginStr + "station nos.    |")
+        For i = ix1 To ix2
+            ' Station number is the distance from XStation0 in units of StationSpacing, which must
+            ' be nonzero. For example, XStation0 = 10, StationSpacing = 5 and XPos = 25 give
+            ' station 3.
+            val = VB6.Format((XPos(i) - XStation0) / StationSpacing, StaFmt)
+            ' Left padding to the format width right-aligns the numbers under the column headings.
+            val = Space(Len(StaFmt) - Len(val)) + val
+            Print(ifid, ga + val + gb)
+        Next i
+        PrintLine(ifid)
+        Print(ifid, MarginStr + "         X =    |")
+        For i = ix1 To ix2
+
+            If bFtIn8ths Then
+
+                ' Only the magnitude is passed, so the sign is added separately through sNeg ahead
+                ' of num.
+                FtIn8ths(System.Math.Abs(XPos(i)), num, den, Decimal_Renamed, bPos)
+
+                ' A space in place of "+" keeps every feet-inches-eighths cell the same width.
+                If bPos Then
+                    sPos = "+"
+                Else
+                    sPos = " "
+                End If
+                If XPos(i) < 0.0# Then
+                    sNeg = "-"
+                Else
+                    sNeg = " "
+                End If
+
+                s = sNeg & VB6.Format(num, "##0")
+                Print(ifid, " " & Space(3 - Len(s)) & s & " " & Space(2 - Len(CStr(den))) & CStr(den) & " " & CStr(Decimal_Renamed) & sPos & " ")
+            Else
+                val = VB6.Format(XPos(i), Fmt)
+                val = Space(Len(Fmt) - Len(val)) + val
+                Print(ifid, " " + val + " ")
+            End If
+        Next i
+        PrintLine(ifid)
+        PrintLine(ifid, MarginStr + New String("-", 65))
+
+        Exit Sub
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Writes one line of the table in two rows. The first row holds the offsets at stations ix1 to
+    ''' ix2. The second holds label fc followed by value c, or a blank margin when lc is False. Row
+    ''' label b and the fc column must fit in 16 characters.
+    ''' </summary>
+    Sub WriteLine(ByVal ifid As Short, ByVal MarginStr As String, ByVal Fmt As String, ByVal fc As String, ByVal ix1 As Short, ByVal ix2 As Short, ByVal b As String, ByVal bCurves As Boolean, ByVal bHeights As Boolean, ByVal bFtIn8ths As Boolean, ByVal i As Short, ByVal nLenFmtStr As Short, ByVal lc As Boolean, ByVal c As Double)
+
+        Dim j As Short
+        Dim k As Short
+        Dim bDefined As Boolean
+        Dim r As Double
+        Dim lSp As String
+        Dim s As String
+        Dim nLenFC As Short
+        Dim bPos As Boolean
+        Dim Decimal_Renamed As Short
+        Dim num As Short
+        Dim den As Short
+        Dim s1 As String
+        Dim sPos As String
+        Dim sNeg As String
+        PrintLine(ifid, MarginStr + Space(16) + "|")
+        nLenFC = Len(fc + Fmt)
+        lSp = ""
+        If nLenFC < 16 Then
+            lSp = Space(16 - nLenFC)
+        End If
+        lSp &= "|"
+
+        ' The loop runs only for k = 1 and 2, so the Case Else branch never executes.
+        For k = 1 To 2
+
+            Select Case k
+                Case 1
+                    Print(ifid, MarginStr & b & Space(16 - Len(b)) & "|")
+                    For j = ix1 To ix2
+                        If bCurves Then
+                            bDefined = Not CurveOffsetsEmpty(j, i)
+                        ElseIf bHeights Then
+                            bDefined = Not HeightsEmpty(j, i)
+                        Else
+                            bDefined = Not HalfBreadthsEmpty(j, i)
+                        End If
+
+                        If bDefined Then
+
+                            If bCurves Then
+                                If bHeights Then
+                                    r = CurveHeights(j, i)
+                                Else
+                                    r = CurveHalfBreadths(j, i)
+                                End If
+                            Else
+                                If bHeights Then
+                                    r = Heights(j, i)
+                                Else
+                                    r = HalfBreadths(j, i)
+                                End If
+                            End If
+
+                            If bFtIn8ths Then
+
+                                FtIn8ths(System.Math.Abs(r), num, den, Decimal_Renamed, bPos)
+
+                                If bPos Then
+                                    sPos = "+"
+                                Else
+                                    sPos = " "
+                                End If
+                                If r < 0.0# Then
+                                    sNeg = "-"
+                                Else
+                                    sNeg = " "
+                                End If
+
+                                s1 = sNeg & VB6.Format(num, "##0")
+                                Print(ifid, " " & Space(3 - Len(s1)) & s1 & " " & Space(2 - Len(CStr(den))) & CStr(den) & " " & CStr(Decimal_Renamed) & sPos & " ")
+                            Else
+                                s = VB6.Format(r, Fmt)
+                                s = Space(Len(Fmt) - Len(s)) + s
+                                Print(ifid, " " + s + " ")
+                            End If
+                        Else
+                            ' A blank cell has the width of a filled " value " cell so that later
+                            ' columns stay aligned.
+                            Print(ifid, Space(nLenFmtStr + 2))
+                        End If
+
+                        ' DoEvents lets the progress dialog handle a Cancel click. Cancelling
+                        ' closes the file and leaves a partial table.
+                        System.Windows.Forms.Application.DoEvents()
+                        If CancelMacro Then
+                            FileClose(ifid)
+                            Exit Sub
+                        End If
+                        ' One step per cell. The bar's Maximum must cover every cell written, or
+                        ' setting Value raises an error.
+                        ProgressDlg.ProgressBar1.Value = ProgressDlg.ProgressBar1.Value + 1
+                    Next j
+
+                    PrintLine(ifid)
+
+                Case 2
+                    If lc Then
+
+                        If bFtIn8ths Then
+                            FtIn8ths(System.Math.Abs(c), num, den, Decimal_Renamed, bPos)
+                            If bPos Then
+                                sPos = "+"
+                            Else
+                                sPos = " "
+                            End If
+                            If c < 0.0# Then
+                                sNeg = "-"
+                            Else
+                                sNeg = " "
+                            End If
+                            s1 = sNeg & VB6.Format(num, "##0")
+                            PrintLine(ifid, MarginStr & fc & Space(3 - Len(s1)) & s1 & " " & Space(2 - Len(CStr(den))) & CStr(den) & " " & CStr(Decimal_Renamed) & sPos + lSp)
+                        Else
+                            s = VB6.Format(c, Fmt)
+                            s = Space(Len(Fmt) - Len(s)) + s
+                            PrintLine(ifid, MarginStr + fc + s + lSp)
+                        End If
+                    Else
+                        PrintLine(ifid, MarginStr + Space(16) + "|")
+                    End If
+
+                Case Else
+                    Print(ifid, Space(16) & "|")
+
+            End Select
+
+        Next k
+
+        Exit Sub
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Writes the same offsets as comma-separated rows. OpenMode.Output replaces any existing file.
+    ''' </summary>
+    Sub SaveCommaDelimitedTextFile()
+        Dim bFtIn8ths As Boolean
+        Dim xs As Integer
+        Dim xe As Integer
+        Dim dx As Integer
+        Dim i As Short
+        Dim j As Short
+        Dim val As String
+        Dim id As Short
+        Dim x As Double
+
+        bFtIn8ths = OptionsDlg._UnitsOpt_1.Checked
+
+        id = FreeFile()
+        FileOpen(id, OptionsDlg.SaveFileDialog1.FileName, OpenMode.Output)
+
+        PrintLine(id, "Table of Offsets")
+        PrintLine(id, maModel.Name & ": " & OptionsDlg.IDMsg.Text)
+        PrintLine(id, "Offsets in " & UnitStr & OffsetsRepresent)
+        PrintLine(id, CStr(Today) & "  " & CStr(TimeOfDay))
+        PrintLine(id)
+
+        xs = 1
+        xe = nXPos
+        dx = 1
+
+        ' Reversed order uses Step -1. With nXPos = 0 neither direction runs a single iteration.
+        If OptionsDlg.DecX.Checked Then
+            xs = nXPos
+            xe = 1
+            dx = -1
+        End If
+
+
+        ' A section is written only if it has rows. Curves appear in both sections, so any curve
+        ' forces both.
+        If (nYPos + nCurveObjs) > 0 Then
+
+
+            'write heights above baseline
+            PrintLine(id, "Heights Above Baseline")
+
+            Print(id, "Stations")
+            For i = xs To xe Step dx
+                x = (XPos(i) - XStation0) / StationSpacing
+                ' Plain decimals are used here whatever the unit option. For example, station 3
+                ' gives "3.000".
+                val = VB6.Format((x), "##0.000")
+                Print(id, "," & val)
+            Next i
+            PrintLine(id)
+            Print(id, "X-Positions")
+            For i = xs To xe Step dx
+
+                ' LTrim keeps padding out of the comma-separated fields.
+                val = LTrim(OffsetString(XPos(i), bFtIn8ths))
+                Print(id, "," & val)
+
+            Next i
+            PrintLine(id)
+            For j = 1 To nYPos
+                val = LTrim(OffsetString(YPos(j), bFtIn8ths))
+                Print(id, "Buttock " & val)
+                For i = xs To xe Step dx
+
+                    If HeightsEmpty(i, j) Then
+                        ' An empty cell still writes its comma so later values stay under the
+                        ' right station.
+                        Print(id, ", ")
+                    Else
+
+                        val = LTrim(OffsetString(Heights(i, j), bFtIn8ths))
+                        Print(id, "," & val)
+                    End If
+
+                    System.Windows.Forms.Application.DoEvents()
+
+                    If CancelMacro Then
+                        FileClose(id)
+                        Exit Sub
+                    End If
+
+                    ' Cells are counted as nXPos times (nYPos + nCurveObjs) here and nXPos times
+                    ' (nZPos + nCurveObjs) below, and the progress bar's Maximum must allow for
+                    ' all of them.
+                    ProgressDlg.ProgressBar1.Value = ProgressDlg.ProgressBar1.Value + 1
+
+                Next i
+                PrintLine(id)
+
+            Next j
+
+            For j = 1 To nCurveObjs
+                Print(id, CurveLabel(j))
+                For i = xs To xe Step dx
+
+                    If CurveOffsetsEmpty(i, j) Then
+                        Print(id, ", ")
+                    Else
+                        val = LTrim(OffsetString(CurveHeights(i, j), bFtIn8ths))
+
+                        Print(id, "," & val)
+                    End If
+
+                    System.Windows.Forms.Application.DoEvents()
+
+                    If CancelMacro Then
+                        FileClose(id)
+                        Exit Sub
+                    End If
+
+                    ProgressDlg.ProgressBar1.Value = ProgressDlg.ProgressBar1.Value + 1
+
+                Next i
+                PrintLine(id)
+
+            Next j
+
+
+        End If
+
+        If (nZPos + nCurveObjs) > 0 Then
+
+            'write half-breadths from CL
+            PrintLine(id, "Halfbreadths From CL")
+
+            Print(id, "Stations")
+            For i = xs To xe Step dx
+                x = (XPos(i) - XStation0) / StationSpacing
+                val = VB6.Format((x), "##0.000")
+                Print(id, "," & val)
+            Next i
+            PrintLine(id)
+            Print(id, "X-Positions")
+            For i = xs To xe Step dx
+
+                val = LTrim(OffsetString(XPos(i), bFtIn8ths))
+                Print(id, "," & val)
+
+            Next i
+            PrintLine(id)
+            For j = 1 To nZPos
+                val = LTrim(OffsetString(ZPos(j), bFtIn8ths))
+                Print(id, "WL " & val)
+                For i = xs To xe Step dx
+
+                    If HalfBreadthsEmpty(i, j) Then
+                        Print(id, ", ")
+                    Else
+
+                        val = LTrim(OffsetString(HalfBreadths(i, j), bFtIn8ths))
+                        Print(id, "," & val)
+                    End If
+
+                    System.Windows.Forms.Application.DoEvents()
+
+                    If CancelMacro Then
+                        FileClose(id)
+                        Exit Sub
+                    End If
+
+                    ProgressDlg.ProgressBar1.Value = ProgressDlg.ProgressBar1.Value + 1
+
+                Next i
+                PrintLine(id)
+
+            Next j
+
+            For j = 1 To nCurveObjs
+                Print(id, CurveLabel(j))
+                For i = xs To xe Step dx
+
+                    If CurveOffsetsEmpty(i, j) Then
+                        Print(id, ", ")
+                    Else
+                        val = LTrim(OffsetString(CurveHalfBreadths(i, j), bFtIn8ths))
+
+                        Print(id, "," & val)
+                    End If
+
+                    System.Windows.Forms.Application.DoEvents()
+
+                    If CancelMacro Then
+                        FileClose(id)
+                        Exit Sub
+                    End If
+
+                    ProgressDlg.ProgressBar1.Value = ProgressDlg.ProgressBar1.Value + 1
+
+                Next i
+                PrintLine(id)
+
+            Next j
+        End If
+
+        FileClose(id)
+
+    End Sub
+
+End Module
