@@ -12,11 +12,7 @@ Partial Module MainMod
 
     'Globals
 
-    Public XPos, YPos, ZPos As Double(), _
-    XStation0, StationSpacing As Double, _
-    Heights As Double(,), HeightsEmpty As Boolean(,), _
-    HalfBreadths As Double(,), HalfBreadthsEmpty As Boolean(,), _
-    CurveHalfBreadths As Double(,), CurveHeights As Double(,), CurveOffsetsEmpty As Boolean(,)
+    Public XPos As Double()
 
     Sub SaveTextFile()
 
@@ -306,6 +302,8 @@ done:
             Startx = 1 + nStationsPerPage * (Page - 1)
             Endx = Startx + nStationsPerPage - 1
             If Endx > nXPos Then Endx = nXPos
+            ' With DecX the pages run from the last station down; the writers step the same way.
+            If OptionsDlg.DecX.Checked Then Startx = nXPos + 1 - Startx : Endx = nXPos + 1 - Endx
             bTabstops = False
             ' Str puts a leading space before a positive number, so the header reads "page 1A".
             ' Sheet A holds heights and sheet B holds half-breadths for the same stations.

@@ -22,7 +22,7 @@ Partial Module MainMod
         Dim val As String
 
         Print(ifid, MarginStr + "station nos.    |")
-        For i = ix1 To ix2
+        For i = ix1 To ix2 Step IIf(ix2 < ix1, -1, 1)
             ' Station number is the distance from XStation0 in units of StationSpacing, which must
             ' be nonzero. For example, XStation0 = 10, StationSpacing = 5 and XPos = 25 give
             ' station 3.
@@ -33,7 +33,7 @@ Partial Module MainMod
         Next i
         PrintLine(ifid)
         Print(ifid, MarginStr + "         X =    |")
-        For i = ix1 To ix2
+        For i = ix1 To ix2 Step IIf(ix2 < ix1, -1, 1)
 
             If bFtIn8ths Then
 
@@ -104,7 +104,7 @@ Partial Module MainMod
             Select Case k
                 Case 1
                     Print(ifid, MarginStr & b & Space(16 - Len(b)) & "|")
-                    For j = ix1 To ix2
+                    For j = ix1 To ix2 Step IIf(ix2 < ix1, -1, 1)
                         If bCurves Then
                             bDefined = Not CurveOffsetsEmpty(j, i)
                         ElseIf bHeights Then
@@ -409,6 +409,129 @@ Partial Module MainMod
 
         FileClose(id)
 
+    End Sub
+
+    ''' <summary>
+    ''' Writes the table as an ASCII DXF drawing: the heading lines, then the heights block and the
+    ''' half-breadths block, each a grid of LINE entities with a TEXT entity per filled cell.
+    ''' </summary>
+    Sub SaveDxfFile()
+        Dim id As Short
+        Dim Y As Double
+
+        id = FreeFile()
+        FileOpen(id, OptionsDlg.SaveFileDialog1.FileName, OpenMode.Output)
+        DxfWrite(id, 0, "SECTION", 2, "ENTITIES")
+        DxfText(id, 0.0#, 0.0#, 0.3, "Table of Offsets", DXF_TEXT_LEFT)
+        DxfText(id, 0.0#, -0.5, 0.2, maModel.Name & ": " & OptionsDlg.IDMsg.Text, DXF_TEXT_LEFT)
+        DxfText(id, 0.0#, -0.9, 0.2, "Offsets in " & UnitStr & OffsetsRepresent, DXF_TEXT_LEFT)
+        DxfText(id, 0.0#, -1.3, 0.2, CStr(Today) & "  " & CStr(TimeOfDay), DXF_TEXT_LEFT)
+        Y = -2.0#
+
+        ' Like the other writers, a cancelled run leaves the rows written so far; the sections are
+        ' still closed so that the drawing opens.
+        If nYPos + nCurveObjs > 0 Then
+            If Not DxfBlock(id, Y, True) Then GoTo done
+        End If
+        If nZPos + nCurveObjs > 0 Then
+            DxfBlock(id, Y, False)
+        End If
+done:
+        DxfWrite(id, 0, "ENDSEC", 0, "EOF")
+        FileClose(id)
+    End Sub
+
+    ''' <summary>
+    ''' Writes one block of the DXF table from its top Y down, and leaves Y below it: the title, the
+    ''' Stations and X-Positions rows, a row per buttock (bHeights) or waterline, then a row per
+    ''' curve. Returns False when the user cancelled.
+    ''' </summary>
+    Private Function DxfBlock(ByVal id As Short, ByRef Y As Double, ByVal bHeights As Boolean) As Boolean
+        Const RowH As Double = 0.3, TextH As Double = 0.15, LabelW As Double = 3.0#, CellW As Double = 1.5
+        Dim i As Short, k As Short, Col As Short, nx1 As Short, nx2 As Short, inc As Short
+        Dim nPos As Short, nRows As Short, bFtIn8ths As Boolean, bEmpty As Boolean
+        Dim Offset As Double, RowY As Double, RowLabel As String
+
+        bFtIn8ths = OptionsDlg._UnitsOpt_1.Checked
+        nx1 = 1 : nx2 = nXPos : inc = 1
+        If OptionsDlg.DecX.Checked Then nx1 = nXPos : nx2 = 1 : inc = -1
+        nPos = If(bHeights, nYPos, nZPos)
+        nRows = nPos + nCurveObjs + 2
+
+        DxfText(id, 0.0#, Y, 0.2, If(bHeights, "Heights Above Baseline", "Halfbreadths From CL"), DXF_TEXT_LEFT)
+        Y = Y - RowH
+        For k = 0 To nRows
+            DxfWrite(id, 0, "LINE", 8, 0, 10, 0.0#, 20, Y - k * RowH, 11, LabelW + nXPos * CellW, 21, Y - k * RowH)
+        Next k
+        DxfWrite(id, 0, "LINE", 8, 0, 10, 0.0#, 20, Y, 11, 0.0#, 21, Y - nRows * RowH)
+        For Col = 0 To nXPos
+            DxfWrite(id, 0, "LINE", 8, 0, 10, LabelW + Col * CellW, 20, Y, 11, LabelW + Col * CellW, 21, Y - nRows * RowH)
+        Next Col
+
+        DxfText(id, 0.1, Y - 0.7 * RowH, TextH, "Stations", DXF_TEXT_LEFT)
+        DxfText(id, 0.1, Y - 1.7 * RowH, TextH, "X-Positions", DXF_TEXT_LEFT)
+        Col = 0
+        For i = nx1 To nx2 Step inc
+            DxfText(id, LabelW + (Col + 0.5) * CellW, Y - 0.7 * RowH, TextH, VB6.Format((XPos(i) - XStation0) / StationSpacing, "##0.000"), DXF_TEXT_CENTER)
+            DxfText(id, LabelW + (Col + 0.5) * CellW, Y - 1.7 * RowH, TextH, LTrim(OffsetString(XPos(i), bFtIn8ths)), DXF_TEXT_CENTER)
+            Col = Col + 1
+        Next i
+
+        For k = 1 To nPos + nCurveObjs
+            RowY = Y - (k + 1.7) * RowH
+            If k > nPos Then
+                RowLabel = CurveLabel(k - nPos)
+            ElseIf bHeights Then
+                RowLabel = "Buttock " & LTrim(OffsetString(YPos(k), bFtIn8ths))
+            Else
+                RowLabel = "WL " & LTrim(OffsetString(ZPos(k), bFtIn8ths))
+            End If
+            DxfText(id, 0.1, RowY, TextH, RowLabel, DXF_TEXT_LEFT)
+            Col = 0
+            For i = nx1 To nx2 Step inc
+                If k > nPos Then
+                    bEmpty = CurveOffsetsEmpty(i, k - nPos)
+                    Offset = If(bHeights, CurveHeights(i, k - nPos), CurveHalfBreadths(i, k - nPos))
+                ElseIf bHeights Then
+                    bEmpty = HeightsEmpty(i, k)
+                    Offset = Heights(i, k)
+                Else
+                    bEmpty = HalfBreadthsEmpty(i, k)
+                    Offset = HalfBreadths(i, k)
+                End If
+                If Not bEmpty Then
+                    DxfText(id, LabelW + (Col + 1) * CellW - 0.1, RowY, TextH, LTrim(OffsetString(Offset, bFtIn8ths)), DXF_TEXT_RIGHT)
+                End If
+                Col = Col + 1
+                System.Windows.Forms.Application.DoEvents()
+                If CancelMacro Then Return False
+                ProgressDlg.ProgressBar1.Value = ProgressDlg.ProgressBar1.Value + 1
+            Next i
+        Next k
+        Y = Y - (nRows + 1) * RowH
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A TEXT entity whose alignment point (X, Y) lies left, centre or right of the text as Justify
+    ''' says.
+    ''' </summary>
+    Private Sub DxfText(ByVal id As Short, ByVal X As Double, ByVal Y As Double, ByVal Height As Double, ByVal Text As String, ByVal Justify As Short)
+        DxfWrite(id, 0, "TEXT", 8, 0, 10, X, 20, Y, 40, Height, 1, Text, 72, Justify, 11, X, 21, Y)
+    End Sub
+
+    ''' <summary>
+    ''' Writes DXF groups given as code, value, code, value ...; numbers with a decimal point.
+    ''' </summary>
+    Private Sub DxfWrite(ByVal id As Short, ByVal ParamArray Groups() As Object)
+        Dim i As Short
+        For i = 0 To UBound(Groups)
+            If TypeOf Groups(i) Is Double Then
+                PrintLine(id, CDbl(Groups(i)).ToString("0.0###", System.Globalization.CultureInfo.InvariantCulture))
+            Else
+                PrintLine(id, CStr(Groups(i)))
+            End If
+        Next i
     End Sub
 
 End Module

@@ -349,7 +349,7 @@ MainCont:
             End If
             TextStr = "Buttock " & OutStr
             X = TableLeft + Col1Width + 4.5
-            Y = TableTop + ColHeaderHeight + (j + 1) * RowHeight + 0.5 * (RowHeight - e.Graphics.MeasureString(TextStr, font10).Width)
+            Y = TableTop + ColHeaderHeight + (j - 1) * RowHeight + 0.5 * (RowHeight - e.Graphics.MeasureString(TextStr, font10).Height)
             e.Graphics.DrawString(TextStr, font10, Brush, X, Y)
             Col = -1
             For i = jstart To jend Step jIncr

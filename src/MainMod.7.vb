@@ -77,10 +77,10 @@ Partial Module MainMod
 
         'Get System of Units
         If OptionsDlg._UnitsOpt_0.Checked Then
-            ' If neither option is checked, FormatStr keeps whatever value it already had.
-            FormatStr = OptionsDlg._UnitsOpt_0.Text
+            ' If neither option is checked, UnitStr keeps whatever value it already had.
+            UnitStr = OptionsDlg._UnitsOpt_0.Text
         ElseIf OptionsDlg._UnitsOpt_1.Checked Then
-            FormatStr = OptionsDlg._UnitsOpt_1.Text
+            UnitStr = OptionsDlg._UnitsOpt_1.Text
         End If
 
         'Get What Offsets Are To
@@ -300,7 +300,7 @@ Partial Module MainMod
                     StringHold = CurveObjs(iPos).Class
                     If StringHold = "Curve" Then
                         CurveTable = CurveObjs(iPos).Table
-                        LargeInt = UBound(CurveTable, 3)
+                        LargeInt = UBound(CurveTable, 3) + 1
                         ReDim Contour(LargeInt, 3)
                         For nCntr = 1 To LargeInt
                             Contour(nCntr, 1) = CurveTable(1, 0, nCntr - 1)

@@ -28,13 +28,13 @@ Partial Module MainMod
         PageNum = 1
         nTable = 1
         UnitsInches = OptionsDlg._UnitsOpt_1.Checked
-        ' Measured against the printer's graphics so text sizes match the printed output.
-        g = printDocument1.PrinterSettings.CreateMeasurementGraphics()
+        ' Measured in the printer's units, 1/100 inch, so text sizes match the printed output.
+        g = Graphics.FromImage(New Bitmap(1, 1)) : g.PageUnit = GraphicsUnit.Inch : g.PageScale = 0.01
         Msg = "Table of Offsets"
         ' Header height is the sum of four lines: title, ID message, units and date/time, with 4,
         ' 2 and 2 units of spacing after the last three.
         HeaderHeight = g.MeasureString(Msg, font16U).Height 'height of first line of header
-        Msg = OptionsDlg.IDMsg.Text 'get identification message
+        Msg = maModel.Name & ": " & OptionsDlg.IDMsg.Text 'get identification message, as PrintHeader draws it
         HeaderHeight = HeaderHeight + g.MeasureString(Msg, font12).Height + 4 'add height for second line of header and space
         Msg = "Offsets in " + UnitStr + OffsetsRepresent
         HeaderHeight = HeaderHeight + g.MeasureString(Msg, font12).Height + 2
@@ -211,8 +211,19 @@ Partial Module MainMod
     End Sub
 
     Private Sub printDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles printDocument1.PrintPage
+        ' Draws in 1/100 inch, the units BeginPrint measures in, for the text as well as the lines.
+        e.Graphics.PageUnit = GraphicsUnit.Point : e.Graphics.Transform = New Drawing2D.Matrix(0.72, 0, 0, 0.72, 0, 0)
         ' PrintTable draws each page with the layout set in BeginPrint.
         PrintTable(e)
+    End Sub
+
+    ''' <summary>
+    ''' Hands the document to the print dialog and prints it when the user says OK; BeginPrint and
+    ''' PrintPage lay out and draw the pages.
+    ''' </summary>
+    Sub PrintOffsetTable()
+        OptionsDlg.PrintDialog1.Document = printDocument1
+        If OptionsDlg.PrintDialog1.ShowDialog() = DialogResult.OK Then printDocument1.Print()
     End Sub
 
 #End Region

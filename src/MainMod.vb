@@ -96,6 +96,59 @@ Partial Module MainMod
 #Region " Subroutines "
 
     ''' <summary>
+    ''' Connects to the host, sorts the selection into stations, buttocks, waterlines and curves,
+    ''' and shows the options dialog. With no host or no station contours selected it says so and
+    ''' ends.
+    ''' </summary>
+    Public Sub Main()
+        Dim Ent As AMSEntity, FixedReals As Object, i As Short, First As Short, Last As Short
+        Dim Unused() As Double
+
+        On Error GoTo NoHost
+        maApp = CreateObject(ServerName & ".Application")
+        maModel = maApp.ActiveModel
+        maSelSet = maModel.SelectionSet
+        SelectedObjects = maSelSet.Entities
+        On Error GoTo 0
+
+        GetContourPositions(SelectedObjects, ContourXYZ.XCONTOUR, nXPos, XPos, XSta0, StaSpacing, True)
+        GetContourPositions(SelectedObjects, ContourXYZ.YCONTOUR, nYPos, YPos, Unused, Unused, True)
+        GetContourPositions(SelectedObjects, ContourXYZ.ZCONTOUR, nZPos, ZPos, Unused, Unused, True)
+        If nXPos = 0 Then
+            MsgBox("No station contours are among the selected " & sCritters & ".", MsgBoxStyle.Exclamation)
+            End
+        End If
+
+        ' A curve takes one entry, a contour that is neither stations, buttocks nor waterlines one
+        ' entry per line, its index in ContourIndex.
+        nCurveObjs = 0
+        For Each Ent In SelectedObjects
+            If Ent.Class = "Curve" Then
+                First = 0 : Last = 0
+            ElseIf Ent.Class = "Contour" And Ent.IsContourXYZ = 0 Then
+                FixedReals = Ent.FixedReals
+                First = FixedReals(1, 1) : Last = FixedReals(2, 1)
+            Else
+                Continue For
+            End If
+            For i = First To Last Step IIf(Last < First, -1, 1)
+                nCurveObjs = CShort(nCurveObjs + 1)
+                ReDim Preserve CurveObjs(nCurveObjs)
+                ReDim Preserve ContourIndex(nCurveObjs)
+                CurveObjs(nCurveObjs) = Ent
+                ContourIndex(nCurveObjs) = i
+            Next i
+        Next
+
+        OptionsDlg.ShowDialog()
+        End
+
+NoHost:
+        MsgBox("No model is open in " & ServerName & ": " & Err.Description, MsgBoxStyle.Exclamation)
+        End
+    End Sub
+
+    ''' <summary>
     ''' Releases the COM wrapper until its reference count reaches zero. Errors are swallowed, and o
     ''' always ends as Nothing.
     ''' </summary>

@@ -9,6 +9,68 @@ Friend Class OptionsDlg
 	Public OkClicked As Boolean
 	
     ''' <summary>
+    ''' Fills the dialog from the selection: station 0 and spacing, in the combo boxes where several
+    ''' candidates were found, the datums, one option in each group, the curve list and the line
+    ''' widths saved at the last OK.
+    ''' </summary>
+    Private Sub OptionsDlg_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        Dim i As Short, sLabel As String
+
+        XPosSta0.Text = XSta0(1)
+        StationSpacing.Text = StaSpacing(1)
+        For i = 1 To UBound(XSta0)
+            cbXSta0.Items.Add(XSta0(i))
+        Next i
+        For i = 1 To UBound(StaSpacing)
+            cbStaSpacing.Items.Add(StaSpacing(i))
+        Next i
+        cbXSta0.SelectedIndex = 0
+        cbStaSpacing.SelectedIndex = 0
+        XPosSta0.Enabled = (UBound(XSta0) = 1)
+        XPosSta0.Visible = XPosSta0.Enabled
+        cbXSta0.Enabled = Not XPosSta0.Enabled
+        cbXSta0.Visible = cbXSta0.Enabled
+        StationSpacing.Enabled = (UBound(StaSpacing) = 1)
+        StationSpacing.Visible = StationSpacing.Enabled
+        cbStaSpacing.Enabled = Not StationSpacing.Enabled
+        cbStaSpacing.Visible = cbStaSpacing.Enabled
+        YCL.Text = "0"
+        ZBL.Text = "0"
+        _UnitsOpt_0.Checked = True
+        _OffsetsToOpt_0.Checked = True
+        _OutputOpt_0.Checked = True
+        IncX.Checked = True
+
+        For i = 1 To nCurveObjs
+            sLabel = CurveObjs(i).Name
+            If CurveObjs(i).Class <> "Curve" Then sLabel = sLabel & " " & ContourIndex(i)
+            CurveList.Items.Add(sLabel).SubItems.Add(CurveObjs(i).Name)
+        Next i
+
+        ThickWidth.Text = GetSetting(THISAPP, "Printer Settings", "Thick Width", "3")
+        ThinWidth.Text = GetSetting(THISAPP, "Printer Settings", "Thin Width", "1")
+    End Sub
+
+    ''' <summary>
+    ''' The spinners set the widths in the boxes, and a width typed in range moves its spinner.
+    ''' </summary>
+    Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown1.ValueChanged
+        ThickWidth.Text = NumericUpDown1.Value
+    End Sub
+
+    Private Sub NumericUpDown2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown2.ValueChanged
+        ThinWidth.Text = NumericUpDown2.Value
+    End Sub
+
+    Private Sub ThickWidth_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThickWidth.TextChanged
+        If Val(ThickWidth.Text) <= NumericUpDown1.Maximum Then NumericUpDown1.Value = Val(ThickWidth.Text)
+    End Sub
+
+    Private Sub ThinWidth_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThinWidth.TextChanged
+        If Val(ThinWidth.Text) <= NumericUpDown2.Maximum Then NumericUpDown2.Value = Val(ThinWidth.Text)
+    End Sub
+
+    ''' <summary>
     ''' End stops the whole application, not just this dialog, so Cancel exits the export entirely.
     ''' </summary>
     Private Sub CancelButton_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButton_Renamed.Click
@@ -94,7 +156,7 @@ ExitSub:
         ' Drops the last four characters of the model name, so "Hull.abc" becomes "Hull
         ' Offsets.txt". A name shorter than four characters makes Left raise an error, which is
         ' reported as canceled.
-        SaveFileDialog1.FileName = Left(maModel.Name, Len(maModel.Name) - 4) + " Offsets." + FileType
+        SaveFileDialog1.FileName = VB.Left(maModel.Name, Len(maModel.Name) - 4) + " Offsets." + FileType
         SaveFileDialog1.OverwritePrompt = True
         SaveFileDialog1.CheckPathExists = True
         bCanceled = (SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.Cancel)

@@ -1,0 +1,103 @@
+' Test helpers: run the program from its start in a child process, through the Driver helper,
+' on a model file, and read what it printed.
+Imports System.Diagnostics
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Module Run
+
+    ''' <summary>The repository's folder, found above the tests' build folder.</summary>
+    Function Repo() As String
+        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not File.Exists(Path.Combine(d, "stubs", "SampleHull.txt"))
+            d = Path.GetDirectoryName(d.TrimEnd(Path.DirectorySeparatorChar))
+        End While
+        Return d
+    End Function
+
+    Function Sample() As String
+        Return Path.Combine(Repo(), "stubs", "SampleHull.txt")
+    End Function
+
+    Function TempFile(ByVal Ending As String) As String
+        Return Path.Combine(Path.GetTempPath(), "msexport-" & Guid.NewGuid().ToString("N") & Ending)
+    End Function
+
+    ''' <summary>Writes a model file of these lines.</summary>
+    Function Model(ByVal ParamArray Lines() As String) As String
+        Dim f As String = TempFile(".txt")
+        File.WriteAllLines(f, Lines)
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' A hull of n stations 2 apart, each the section (0, 0), (3, 1), (4, 4), with nLevels buttocks
+    ''' and nLevels waterlines 0.25 apart.
+    ''' </summary>
+    Function Wide(ByVal n As Integer, ByVal nLevels As Integer) As String
+        Dim lines As New List(Of String) From {"model WideHull.hul", "plane T 0,0,0 1,0,0", "plane P 0,0,0 0,1,0",
+            "plane W 0,0,0 0,0,1", "contour S Contours T 1 0 " & (n - 1) & " 0 2",
+            "contour B Contours P 2 1 " & nLevels & " 0 0.25", "contour WL Contours W 3 1 " & nLevels & " 0 0.25",
+            "select S B WL"}
+        For i = 0 To n - 1
+            lines.Add(String.Format("line S {0} {1},0,0 {1},3,1 {1},4,4", i, 2 * i))
+        Next
+        Return Model(lines.ToArray())
+    End Function
+
+    ''' <summary>Runs the program on ModelFile with the Driver's steps; returns what it wrote.</summary>
+    Function Program(ByVal ModelFile As String, ByVal ParamArray Steps() As String) As String
+        Return ProgramIn(TempFile(""), ModelFile, Steps)
+    End Function
+
+    ''' <summary>The same, with Home as the home folder, where the saved settings live.</summary>
+    Function ProgramIn(ByVal Home As String, ByVal ModelFile As String, ByVal ParamArray Steps() As String) As String
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Driver.exe") & """ " &
+                                         String.Join(" ", Steps.Select(Function(s) """" & s & """")))
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        info.EnvironmentVariables("AMS_MODEL") = ModelFile
+        info.EnvironmentVariables("MONO_IOMAP") = "all"
+        info.EnvironmentVariables("HOME") = Home
+        Directory.CreateDirectory(Home)
+        Using p As Process = Process.Start(info)
+            Dim output = p.StandardOutput.ReadToEndAsync()
+            If Not p.WaitForExit(120000) Then
+                p.Kill()
+                Assert.True(False, "The program did not end: " & output.Result)
+            End If
+            Return output.Result
+        End Using
+    End Function
+
+    ''' <summary>The lines of a file, or of what the program wrote.</summary>
+    Function Lines(ByVal Text As String) As String()
+        Return Text.Replace(vbCr, "").Split({vbLf}, StringSplitOptions.None)
+    End Function
+
+    ''' <summary>
+    ''' The text of the newest PDF that the PDF printer wrote since Since, page First to Last,
+    ''' with runs of blanks made one.
+    ''' </summary>
+    Function Printed(ByVal Since As DateTime, Optional ByVal First As Integer = 1, Optional ByVal Last As Integer = 999) As String
+        Dim folder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim pdf As FileInfo = Nothing
+        For i = 1 To 60
+            If Directory.Exists(folder) Then
+                pdf = New DirectoryInfo(folder).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= Since).OrderBy(Function(f) f.LastWriteTime).LastOrDefault()
+            End If
+            If pdf IsNot Nothing AndAlso pdf.Length > 0 AndAlso DateTime.Now - pdf.LastWriteTime > TimeSpan.FromSeconds(1) Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.NotNull(pdf)
+        Dim info As New ProcessStartInfo("pdftotext", "-layout -f " & First & " -l " & Last & " """ & pdf.FullName & """ -")
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Using p As Process = Process.Start(info)
+            Dim found As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return System.Text.RegularExpressions.Regex.Replace(found, "[ \t]+", " ")
+        End Using
+    End Function
+
+End Module
