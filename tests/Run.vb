@@ -75,11 +75,21 @@ Module Run
         Return Text.Replace(vbCr, "").Split({vbLf}, StringSplitOptions.None)
     End Function
 
+    ''' <summary>What pdfinfo says of the newest PDF printed since Since.</summary>
+    Function PdfInfo(ByVal Since As DateTime) As String
+        Return Tool("pdfinfo", """" & NewestPdf(Since) & """")
+    End Function
+
     ''' <summary>
-    ''' The text of the newest PDF that the PDF printer wrote since Since, page First to Last,
-    ''' with runs of blanks made one.
+    ''' The text of pages First to Last of the newest PDF printed since Since, with runs of
+    ''' blanks made one.
     ''' </summary>
     Function Printed(ByVal Since As DateTime, Optional ByVal First As Integer = 1, Optional ByVal Last As Integer = 999) As String
+        Dim text As String = Tool("pdftotext", "-layout -f " & First & " -l " & Last & " """ & NewestPdf(Since) & """ -")
+        Return System.Text.RegularExpressions.Regex.Replace(text, "[ \t]+", " ")
+    End Function
+
+    Private Function NewestPdf(ByVal Since As DateTime) As String
         Dim folder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim pdf As FileInfo = Nothing
         For i = 1 To 60
@@ -90,13 +100,17 @@ Module Run
             Threading.Thread.Sleep(500)
         Next
         Assert.NotNull(pdf)
-        Dim info As New ProcessStartInfo("pdftotext", "-layout -f " & First & " -l " & Last & " """ & pdf.FullName & """ -")
+        Return pdf.FullName
+    End Function
+
+    Private Function Tool(ByVal Name As String, ByVal Arguments As String) As String
+        Dim info As New ProcessStartInfo(Name, Arguments)
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
         Using p As Process = Process.Start(info)
             Dim found As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
-            Return System.Text.RegularExpressions.Regex.Replace(found, "[ \t]+", " ")
+            Return found
         End Using
     End Function
 

@@ -10,7 +10,7 @@
 '   print                    answers the print dialog with Print
 '   pagesetup                answers the page setup dialog: landscape, then OK
 '   about                    writes what the About box shows, then clicks its Ok
-'   cancel                   clicks Cancel on the progress dialog
+'   cancel:N                 clicks Cancel on the progress dialog once its bar is at N
 '   close:Form               closes the options dialog or the progress dialog
 '   show:Control.Property    writes the property's value
 ' Messages are written as "MESSAGE: text" and answered with OK; the progress bar's value and
@@ -20,14 +20,19 @@ Imports MSExportOffsetTable
 
 Module Driver
     Private ReadOnly Steps As New Queue(Of String)
+    Private Ticker As Threading.Timer
+    Private ReadOnly Invoker As New Control()
 
     Sub Main(ByVal args() As String)
         For Each a In args
             Steps.Enqueue(a)
         Next
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, AddressOf Tick
-        t.Start()
+        ' A Windows Forms timer slows Mono's Application.DoEvents to a crawl, so a thread's timer
+        ' posts each tick to the program's thread instead.
+        Invoker.CreateControl()
+        Ticker = New Threading.Timer(Sub() Invoker.BeginInvoke(New Action(AddressOf Tick)), Nothing, 100, 100)
+        ' The bar repaints as it steps, so a step waiting on the run is taken in time.
+        AddHandler Forms.ProgressDlg.ProgressBar1.Paint, Sub() Tick()
         AddHandler Forms.ProgressDlg.VisibleChanged, Sub() Console.WriteLine("PROGRESS: " & Forms.ProgressDlg.ProgressBar1.Value & " of " & Forms.ProgressDlg.ProgressBar1.Maximum)
         MainMod.Main()
     End Sub
@@ -54,10 +59,10 @@ Module Driver
     End Function
 
     Private Sub Later(ByVal Act As Action)
-        Forms.OptionsDlg.BeginInvoke(Act)
+        Invoker.BeginInvoke(Act)
     End Sub
 
-    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Tick()
         Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
         If box IsNot Nothing Then
             Console.WriteLine("MESSAGE: " & box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
@@ -107,7 +112,7 @@ Module Driver
             Case "spin"
                 CType(Ctl(arg), NumericUpDown).UpButton()
             Case "cancel"
-                If Not Forms.ProgressDlg.Visible Then Return
+                If Not Forms.ProgressDlg.Visible OrElse Forms.ProgressDlg.ProgressBar1.Value < Val(arg) Then Return
                 Forms.ProgressDlg.CancelBtn.PerformClick()
             Case "close"
                 Dim f As Form = If(arg = "ProgressDlg", Forms.ProgressDlg, Forms.OptionsDlg)
