@@ -56,16 +56,18 @@ Module Run
                                          String.Join(" ", Steps.Select(Function(s) """" & s & """")))
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
+        info.RedirectStandardError = True
         info.EnvironmentVariables("AMS_MODEL") = ModelFile
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         info.EnvironmentVariables("HOME") = Home
         Directory.CreateDirectory(Home)
         Using p As Process = Process.Start(info)
-            Dim output = p.StandardOutput.ReadToEndAsync()
+            Dim output = p.StandardOutput.ReadToEndAsync(), errors = p.StandardError.ReadToEndAsync()
             If Not p.WaitForExit(120000) Then
                 p.Kill()
                 Assert.True(False, "The program did not end: " & output.Result)
             End If
+            Assert.True(p.ExitCode = 0, "The program failed: " & output.Result & errors.Result)
             Return output.Result
         End Using
     End Function

@@ -22,9 +22,21 @@ Module Driver
     Private ReadOnly Steps As New Queue(Of String)
     Private Ticker As Threading.Timer
     Private ReadOnly Invoker As New Control()
+    Private Busy As Boolean
 
+    ''' <summary>
+    ''' Runs the program as its own entry assembly, in a domain of its own, with the steps taken
+    ''' there.
+    ''' </summary>
     Sub Main(ByVal args() As String)
-        For Each a In args
+        Dim program As AppDomain = AppDomain.CreateDomain("program", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        program.SetData("steps", args)
+        program.DoCallBack(AddressOf Start)
+        program.ExecuteAssembly(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MSExportOffsetTable.exe"))
+    End Sub
+
+    Private Sub Start()
+        For Each a As String In AppDomain.CurrentDomain.GetData("steps")
             Steps.Enqueue(a)
         Next
         ' A Windows Forms timer slows Mono's Application.DoEvents to a crawl, so a thread's timer
@@ -34,7 +46,6 @@ Module Driver
         ' The bar repaints as it steps, so a step waiting on the run is taken in time.
         AddHandler Forms.ProgressDlg.ProgressBar1.Paint, Sub() Tick()
         AddHandler Forms.ProgressDlg.VisibleChanged, Sub() Console.WriteLine("PROGRESS: " & Forms.ProgressDlg.ProgressBar1.Value & " of " & Forms.ProgressDlg.ProgressBar1.Maximum)
-        MainMod.Main()
     End Sub
 
     Private Function Forms() As MSExportOffsetTable.My.MyProject.MyForms
@@ -70,7 +81,17 @@ Module Driver
             Later(AddressOf ok.PerformClick)
             Return
         End If
-        If Steps.Count = 0 Then Return
+        ' A tick that comes while a step waits in a modal loop only answers messages.
+        If Steps.Count = 0 Or Busy Then Return
+        Busy = True
+        Try
+            TakeStep()
+        Finally
+            Busy = False
+        End Try
+    End Sub
+
+    Private Sub TakeStep()
         Dim s As String = Steps.Peek(), arg As String = s.Substring(s.IndexOf(":") + 1)
         Select Case s.Split(":"c)(0)
             Case "save"
