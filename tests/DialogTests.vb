@@ -20,6 +20,18 @@ Public Class DialogTests
                      Lines(ProgramIn(home, Sample(), "show:ThickWidth.Text", "show:ThinWidth.Text", "close:OptionsDlg")))
     End Sub
 
+    ''' <summary>The printed grid is drawn with the widths: wider lines put more ink on the page.</summary>
+    <Fact>
+    Public Sub LineWidths_DrawThePrintedGrid()
+        Dim ink As New List(Of Integer)
+        For Each widths In {({"1", "1"}), ({"8", "3"})}
+            Dim since = DateTime.Now.AddSeconds(-1)
+            Program(Sample(), "_OutputOpt_5.Checked=True", "type:ThickWidth=" & widths(0), "type:ThinWidth=" & widths(1), "click:OKButton", "print")
+            ink.Add(Inked(since))
+        Next
+        Assert.True(ink(1) > ink(0) * 1.5, String.Join(" < ", ink))
+    End Sub
+
     <Fact>
     Public Sub PrinterOptions_OnlyWithThePrintOutput()
         Dim shown = Program(Sample(), "show:PageSetup.Enabled", "_OutputOpt_5.Checked=True", "show:PageSetup.Enabled",

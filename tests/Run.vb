@@ -91,6 +91,18 @@ Module Run
         Return System.Text.RegularExpressions.Regex.Replace(text, "[ \t]+", " ")
     End Function
 
+    ''' <summary>The dark pixels of the first page of the newest PDF printed since Since, at 50 dpi.</summary>
+    Function Inked(ByVal Since As DateTime) As Integer
+        Dim image As String = TempFile("")
+        Tool("pdftoppm", "-gray -r 50 -f 1 -l 1 -singlefile """ & NewestPdf(Since) & """ """ & image & """")
+        Dim bytes() As Byte = File.ReadAllBytes(image & ".pgm")
+        Dim start As Integer = 0
+        For line = 1 To 3
+            start = Array.IndexOf(bytes, CByte(10), start) + 1
+        Next
+        Return bytes.Skip(start).Count(Function(b) b < 128)
+    End Function
+
     Private Function NewestPdf(ByVal Since As DateTime) As String
         Dim folder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim pdf As FileInfo = Nothing

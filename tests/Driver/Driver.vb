@@ -21,7 +21,7 @@ Imports MSExportOffsetTable
 Module Driver
     Private ReadOnly Steps As New Queue(Of String)
     Private Ticker As Threading.Timer
-    Private ReadOnly Invoker As New Control()
+    Private Invoker As Control
     Private Busy As Boolean
 
     ''' <summary>
@@ -41,6 +41,7 @@ Module Driver
         Next
         ' A Windows Forms timer slows Mono's Application.DoEvents to a crawl, so a thread's timer
         ' posts each tick to the program's thread instead.
+        Invoker = New Control()
         Invoker.CreateControl()
         Ticker = New Threading.Timer(Sub() Invoker.BeginInvoke(New Action(AddressOf Tick)), Nothing, 100, 100)
         ' The bar repaints as it steps, so a step waiting on the run is taken in time.
