@@ -41,18 +41,13 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Shared Current As Application
         Public ReadOnly Workbooks As New Workbooks(Me)
         Friend ActiveSheet As Worksheet
-        Private _Visible As Boolean
 
         Public Sub New()
             Current = Me
         End Sub
 
-        Public Property Visible As Boolean
-            Get
-                Return _Visible
-            End Get
+        Public WriteOnly Property Visible As Boolean
             Set(ByVal value As Boolean)
-                _Visible = value
                 If value Then ActiveSheet.Show()
             End Set
         End Property
@@ -168,12 +163,7 @@ Namespace Microsoft.Office.Interop.Excel
             Me.Keys = Keys
         End Sub
 
-        Friend Property Item(ByVal Name As String) As Object
-            Get
-                Dim cell As Dictionary(Of String, Object) = Nothing
-                If Application.Current.ActiveSheet.Cells.TryGetValue(Keys.First(), cell) AndAlso cell.ContainsKey(Name) Then Return cell(Name)
-                Return Nothing
-            End Get
+        Friend WriteOnly Property Item(ByVal Name As String) As Object
             Set(ByVal value As Object)
                 For Each key In Keys
                     If Not Application.Current.ActiveSheet.Cells.ContainsKey(key) Then Application.Current.ActiveSheet.Cells(key) = New Dictionary(Of String, Object)
@@ -182,66 +172,42 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        Public Property Value As Object
-            Get
-                Return Item("Value")
-            End Get
+        Public WriteOnly Property Value As Object
             Set(ByVal v As Object)
                 Item("Value") = v
             End Set
         End Property
-        Public Property NumberFormat As Object
-            Get
-                Return Item("NumberFormat")
-            End Get
+        Public WriteOnly Property NumberFormat As Object
             Set(ByVal v As Object)
                 Item("NumberFormat") = v
             End Set
         End Property
-        Public Property HorizontalAlignment As Object
-            Get
-                Return Item("HorizontalAlignment")
-            End Get
+        Public WriteOnly Property HorizontalAlignment As Object
             Set(ByVal v As Object)
                 Item("HorizontalAlignment") = v
             End Set
         End Property
-        Public Property VerticalAlignment As Object
-            Get
-                Return Item("VerticalAlignment")
-            End Get
+        Public WriteOnly Property VerticalAlignment As Object
             Set(ByVal v As Object)
                 Item("VerticalAlignment") = v
             End Set
         End Property
-        Public Property Orientation As Object
-            Get
-                Return Item("Orientation")
-            End Get
+        Public WriteOnly Property Orientation As Object
             Set(ByVal v As Object)
                 Item("Orientation") = v
             End Set
         End Property
-        Public Property WrapText As Object
-            Get
-                Return Item("WrapText")
-            End Get
+        Public WriteOnly Property WrapText As Object
             Set(ByVal v As Object)
                 Item("WrapText") = v
             End Set
         End Property
-        Public Property ColumnWidth As Object
-            Get
-                Return Item("ColumnWidth")
-            End Get
+        Public WriteOnly Property ColumnWidth As Object
             Set(ByVal v As Object)
                 Item("ColumnWidth") = v
             End Set
         End Property
-        Public Property RowHeight As Object
-            Get
-                Return Item("RowHeight")
-            End Get
+        Public WriteOnly Property RowHeight As Object
             Set(ByVal v As Object)
                 Item("RowHeight") = v
             End Set
@@ -273,34 +239,22 @@ Namespace Microsoft.Office.Interop.Excel
             Me.Prefix = Prefix
         End Sub
 
-        Public Property Size As Object
-            Get
-                Return Owner.Item(Prefix & "Size")
-            End Get
+        Public WriteOnly Property Size As Object
             Set(ByVal v As Object)
                 Owner.Item(Prefix & "Size") = v
             End Set
         End Property
-        Public Property Underline As Object
-            Get
-                Return Owner.Item(Prefix & "Underline")
-            End Get
+        Public WriteOnly Property Underline As Object
             Set(ByVal v As Object)
                 Owner.Item(Prefix & "Underline") = v
             End Set
         End Property
-        Public Property LineStyle As Object
-            Get
-                Return Owner.Item(Prefix & "LineStyle")
-            End Get
+        Public WriteOnly Property LineStyle As Object
             Set(ByVal v As Object)
                 Owner.Item(Prefix & "LineStyle") = v
             End Set
         End Property
-        Public Property Weight As Object
-            Get
-                Return Owner.Item(Prefix & "Weight")
-            End Get
+        Public WriteOnly Property Weight As Object
             Set(ByVal v As Object)
                 Owner.Item(Prefix & "Weight") = v
             End Set

@@ -74,6 +74,19 @@ Public Class OutputTests
                       "Chine,2.500,2.750,1.750,0.250", ""}, Lines(File.ReadAllText(f)).Skip(5))
     End Sub
 
+    ''' <summary>Each line of a contour that is neither stations, buttocks nor waterlines is a curve row.</summary>
+    <Fact>
+    Public Sub ContourLines_AreCurveRows()
+        Dim f = TempFile(".txt")
+        Dim m = Model("model Snake.hul", "plane T 0,0,0 1,0,0", "plane D 0,0,0 0,1,1", "contour S Contours T 1 0 2 0 10",
+                      "line S 0 0,0,0 0,1,1", "line S 1 10,0,0 10,1,1", "line S 2 20,0,0 20,1,1", "contour Snake Contours D 0 1 2 0 1", "line Snake 1 -5,1,1 25,2,1", "line Snake 2 -5,2,3 25,4,3",
+                      "select S Snake")
+        Program(m, "_OutputOpt_3.Checked=True", "click:OKButton", "save:" & f)
+        Assert.Equal({"Snake 1,1.000,1.000,1.000", "Snake 2,3.000,3.000,3.000", "Halfbreadths From CL",
+                      "Stations,0.000,1.000,2.000", "X-Positions,0.000,10.000,20.000",
+                      "Snake 1,1.167,1.500,1.833", "Snake 2,2.333,3.000,3.667", ""}, Lines(File.ReadAllText(f)).Skip(8))
+    End Sub
+
     ''' <summary>Cancel while the file is written stops the run and leaves the part written, closed.</summary>
     <Fact>
     Public Sub Cancel_StopsTheRunAndClosesTheFile()
