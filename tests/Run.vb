@@ -1,6 +1,5 @@
 ' Test helpers: run the program from its start in a child process, through the Driver helper,
 ' on a model file, and read what it printed.
-Imports System.Diagnostics
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
