@@ -6,8 +6,8 @@ Partial Module MainMod
 
     Sub MakeTableInExcel()
         ' Error handling is staged. A failure here reports that Excel could not be started, and a
-        ' failure in the next three steps reports that the workbook could not be opened. After On
-        ' Error GoTo 0, later errors are raised to the caller.
+        ' failure in the next three steps quits Excel and reports that the workbook could not be
+        ' opened. Later errors quit Excel and are raised to the caller.
         On Error GoTo MakeTableError
         Dim ExcelApp As Excel.Application = CreateObject("Excel.Application")
         On Error GoTo OpenExcelError
@@ -16,7 +16,7 @@ Partial Module MainMod
         ' xlWBATWorksheet gives a workbook with a single worksheet, which is made active before
         ' the Range writes below.
         WB.Worksheets("sheet1").Activate()
-        On Error GoTo 0
+        On Error GoTo WriteError
         Dim RangeStr As String
         Dim FromCell As String
         Dim AllOfItCell As String
@@ -363,7 +363,12 @@ MakeTableError:
         MsgBox("Error " & Err.Number & ": " & Err.Description & ". Could not open Excel.", MsgBoxStyle.Exclamation)
         Exit Sub
 OpenExcelError:
+        ExcelApp.Quit()
         MsgBox("Error " & Err.Number & ": " & Err.Description & ". Could not open workbook in Excel.", MsgBoxStyle.Exclamation)
+        Exit Sub
+WriteError:
+        ExcelApp.Quit()
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Sub
 
 End Module

@@ -52,10 +52,11 @@ Partial Module MainMod
             For k = 1 To nYPos
                 If Not HeightsEmpty(i, k) Then
                     iStrLen = Len(LTrim(OffsetString(Heights(i, k), bColOpt)))
-                    ' The first non-empty height seeds nBuks. Station numbers, X-positions and
-                    ' half-breadths are maxed in later, so nBuks covers every printed cell.
+                    ' The first non-empty height seeds nBuks, keeping any wider curve height found
+                    ' before it. Station numbers, X-positions and half-breadths are maxed in
+                    ' later, so nBuks covers every printed cell.
                     If bFirstCol Then
-                        nBuks = iStrLen : bFirstCol = False
+                        nBuks = Max(nBuks, iStrLen) : bFirstCol = False
                     Else
                         If iStrLen > nBuks Then nBuks = iStrLen
                     End If

@@ -14,7 +14,7 @@ Partial Module MainMod
         ' Page number counted over both tables, e.g. nPages = 3, nTable = 2, PageNum = 1 prints
         ' "Page 4".
         PageNumRel = PageNum + (nTable - 1) * nPages
-        Dim Brush As New SolidBrush(Color.Black)
+        Dim Brush As Brush = Brushes.Black
         Dim FirstXPos, LastXPos As Short
         ' Station columns on this page, e.g. nXPerPage = 8 and PageNum = 2 give 9 to 16, clipped
         ' to nXPos on the last page.
@@ -87,7 +87,7 @@ Partial Module MainMod
 
     Public Sub PrintHeader(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByRef HeaderHeight As Double, ByRef MaxTableWidth As Double, ByRef TableTop As Double, ByRef MargLeft As Double)
         Dim TextString As String
-        Dim Brush As New SolidBrush(Color.Black)
+        Dim Brush As Brush = Brushes.Black
         Dim Title1Height, Title2Height, Title3Height, TitleLeft As Double
 
         'Center relative to area of the page between L and R margins
@@ -217,13 +217,14 @@ Partial Module MainMod
             e.Graphics.DrawLine(Brush2, pxFrom, pyFrom, pxTo, pyTo)
 MainCont:
         Next VertLineX
+        ThickPen.Dispose() : Brush2.Dispose()
 
     End Sub
 
     Public Sub PrintRowHeadersHeights(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByRef TableLeft As Double, ByRef TableTop As Double, ByRef ColHeaderHeight As Double, ByRef Col1Width As Double, ByRef RowHeight As Double)
 
         Dim TextString As String
-        Dim Brush As New SolidBrush(Color.Black)
+        Dim Brush As Brush = Brushes.Black
         Dim X, Y As Double
         ' No rows prints nothing. One or two rows give a label split over that many rows. Larger
         ' blocks get three words centred on the block's middle, one row apart.
@@ -264,7 +265,7 @@ MainCont:
 
     Public Sub PrintColHeaders(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByRef TableLeft As Double, ByRef TableTop As Double, ByRef Col1Width As Double, ByRef Col2Width As Double, ByRef ColnWidth As Double, ByRef RowHeight As Double, ByRef FirstX As Short, ByRef LastX As Short)
         Dim TextString As String
-        Dim Brush As New SolidBrush(Color.Black)
+        Dim Brush As Brush = Brushes.Black
 
         'print stations and X positions
         'Stations
@@ -322,7 +323,7 @@ MainCont:
 
     Public Function PrintHeights(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByRef TableLeft As Double, ByRef TableTop As Double, ByRef Col1Width As Double, ByRef Col2Width As Double, ByRef ColnWidth As Double, ByRef RowHeight As Double, ByRef FirstX As Short, ByRef LastX As Short) As Boolean
 
-        Dim Brush As New SolidBrush(Color.Black)
+        Dim Brush As Brush = Brushes.Black
         Dim ReverseText As Boolean
         ReverseText = OptionsDlg._UnitsOpt_1.Checked
         Dim i, j As Short, jstart, jend As Integer
@@ -421,7 +422,7 @@ MainCont:
         Dim Col, jIncr As Integer
         Dim TextStr, OutStr As String
         Dim X, Y, YOffset As Double
-        Dim Brush As New SolidBrush(Color.Black)
+        Dim Brush As Brush = Brushes.Black
         Dim ReverseText As Boolean
         ReverseText = OptionsDlg._UnitsOpt_1.Checked
 
@@ -509,7 +510,7 @@ MainCont:
     Public Sub PrintRowHeadersHalfBreadths(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByRef TableLeft As Double, ByRef TableTop As Double, ByRef ColHeaderHeight As Double, ByRef Col1Width As Double, ByRef RowHeight As Double, ByRef nTables As Short)
 
         Dim TextString As String
-        Dim Brush As New SolidBrush(Color.Black)
+        Dim Brush As Brush = Brushes.Black
         Dim X, Y, YOffset As Double
 
         ' Unlike PrintHalfBreadths, YOffset here is already in page units (rows × RowHeight).

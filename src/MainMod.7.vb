@@ -433,7 +433,7 @@ Partial Module MainMod
             End If
         Next
         ' Error views and interactive mode are restored only once every station is done. A cancel
-        ' restores the error view at CancelGoto instead.
+        ' restores the error view at CancelGoto instead, an error at MacroErr.
         maViews.SuppressErrorView = False
         maApp.Interactive = True
 
@@ -493,9 +493,12 @@ ModelGone:
         MsgBox("Model no longer available.", MsgBoxStyle.Exclamation)
         GoTo Formclose
 
-' Falls through into Done, which sets Interactive again, and then into Formclose.
+' Closes any file an output left open and shows the error views again, then falls through into
+' Done, which sets Interactive again, and then into Formclose.
 MacroErr:
         maApp.Interactive = True
+        maViews.SuppressErrorView = False
+        FileClose()
         MsgBox("Error " & Err.Number & ": " & Err.Description, MsgBoxStyle.Exclamation)
 
 Done:

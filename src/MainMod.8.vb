@@ -175,8 +175,8 @@ Partial Module MainMod
             TableWidth = FullTableWidth
         Else
             ' Int floors, so only whole station columns are placed beside the two label columns on
-            ' each page.
-            nXPerPage = Int((MaxTableWidth - Col1Width - Col2Width) / ColnWidth)
+            ' each page, and at least one where the label columns leave no room for a whole one.
+            nXPerPage = Math.Max(1, Int((MaxTableWidth - Col1Width - Col2Width) / ColnWidth))
             TableWidth = Col1Width + Col2Width + nXPerPage * ColnWidth
             ' CInt rounds to nearest (even on .5), so the quotient can come out low; the next line
             ' adds the missing page. E.g. nXPos=10, nXPerPage=4: 2.5 rounds to 2, 2*4=8<10, so

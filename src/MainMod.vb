@@ -251,9 +251,9 @@ NoHost:
                             Case "CvContours"
                                 '========================================================
                                 'Load Eval array with Z values
-                                ReDim qAux(CShort(finish - START) + 1)
+                                ReDim qAux(Abs(finish - START) + 1)
                                 For i = START To finish Step Increment
-                                    qAux(i - START + 1) = qMid + i * qSpacing
+                                    qAux(Abs(i - START) + 1) = qMid + i * qSpacing
                                 Next i
 
                                 EvalCurve = VB6.CopyArray(qAux)
@@ -334,7 +334,7 @@ NoHost:
                                 Case "Contours"
                                     q(nPos) = ConCoor(1, ContourType) + (qMid + i * qSpacing) * Sign(ConCoor(2, ContourType))
                                 Case "CvContours"
-                                    q(nPos) = EvalLine(i - START + 1, ContourType)
+                                    q(nPos) = EvalLine(Abs(i - START) + 1, ContourType)
                                 Case Else
                                     q(nPos) = qMid + i * qSpacing
                             End Select
@@ -357,7 +357,7 @@ NoHost:
             Sort(bAscending, nPos, q, ConSurfs)
         End If
 
-        RemoveDuplicates(nPos, q)
+        RemoveDuplicates(nPos, q, ConSurfs)
 
     End Sub
     ''' <summary>
@@ -409,7 +409,7 @@ NoHost:
                     For j = 1 To UBound(ConSurfs(i - 1))
                         bFound = False
                         For k = 1 To UBound(ConSurfs(i))
-                            If ConSurfs(i - 1)(j) = ConSurfs(i)(k) Then
+                            If ConSurfs(i - 1)(j) Is ConSurfs(i)(k) Then
                                 bFound = True
                                 Exit For
                             End If

@@ -134,7 +134,7 @@ ExitSub:
 
     ''' <summary>
     ''' bCanceled is True on Cancel and also on any error, so a failure while preparing the dialog
-    ''' behaves like a cancel.
+    ''' is reported and then behaves like a cancel.
     ''' </summary>
     Public Sub GetFileName(ByRef FileType As String, ByRef bCanceled As Boolean)
 
@@ -154,9 +154,8 @@ ExitSub:
         SaveFileDialog1.DefaultExt = FileType
         SaveFileDialog1.InitialDirectory = maModel.Path
         ' Drops the last four characters of the model name, so "Hull.abc" becomes "Hull
-        ' Offsets.txt". A name shorter than four characters makes Left raise an error, which is
-        ' reported as canceled.
-        SaveFileDialog1.FileName = VB.Left(maModel.Name, Len(maModel.Name) - 4) + " Offsets." + FileType
+        ' Offsets.txt". A name shorter than four characters is kept whole.
+        SaveFileDialog1.FileName = VB.Left(maModel.Name, Len(maModel.Name) - IIf(Len(maModel.Name) < 4, 0, 4)) + " Offsets." + FileType
         SaveFileDialog1.OverwritePrompt = True
         SaveFileDialog1.CheckPathExists = True
         bCanceled = (SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.Cancel)
@@ -165,6 +164,7 @@ NormalExit:
         Exit Sub
 
 GetOffsetFileError:
+        MsgBox("Error " & Err.Number & ": " & Err.Description, MsgBoxStyle.Exclamation)
         bCanceled = True
         Exit Sub
 

@@ -51,6 +51,12 @@ Namespace Microsoft.Office.Interop.Excel
                 If value Then ActiveSheet.Show()
             End Set
         End Property
+
+        ''' <summary>Closes the application, its sheets unshown.</summary>
+        Public Sub Quit()
+            ActiveSheet = Nothing
+            Current = Nothing
+        End Sub
     End Class
 
     Public Class Workbooks

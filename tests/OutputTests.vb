@@ -193,4 +193,16 @@ Public Class OutputTests
         Assert.DoesNotContain("Buttock", final)
     End Sub
 
+    ''' <summary>A curve label wider than the page leaves room for a station a page.</summary>
+    <Fact>
+    Public Sub Print_LongCurveLabelStillPrintsEveryStation()
+        Dim since = DateTime.Now.AddSeconds(-1)
+        Dim m = Model(File.ReadAllLines(Sample()).Select(Function(l) l.Replace("Chine", "ChineFromTheStemToTheTransomAlongTheLowerEdgeOfTheTopsidePlating")).ToArray())
+        Dim shown = Program(m, "_OutputOpt_5.Checked=True", "click:OKButton", "print")
+        Assert.DoesNotContain("MESSAGE", shown)
+        Dim text = Printed(since)
+        Assert.Contains("Page 4", text)
+        Assert.Contains("0.833", text)
+    End Sub
+
 End Class

@@ -43,6 +43,27 @@ Public Class RuleTests
         Assert.Equal({0.0, 10.0, 20.0, 30.0, 40.0}, q.Skip(1).Take(n))
         Assert.Equal({0.0}, pos0.Skip(1))
         Assert.Equal({10.0}, spacing.Skip(1))
+        ' Lines numbered down from the start lie along the curve the other way.
+        sel = Selection("curve Keel 0,0,0 40,0,-4", "contour S CvContours Keel 1 4 0 0 0.25", "select S")
+        MainMod.GetContourPositions(sel, MainMod.ContourXYZ.XCONTOUR, n, q, pos0, spacing, True)
+        Assert.Equal({0.0, 10.0, 20.0, 30.0, 40.0}, q.Skip(1).Take(n))
+        Assert.Equal({40.0}, pos0.Skip(1))
+    End Sub
+
+    ''' <summary>
+    ''' The surfaces of each contour line stay beside its position: a position that two contours
+    ''' give counts once, with the surfaces of both.
+    ''' </summary>
+    <Fact>
+    Public Sub GetContourPositions_KeepsTheSurfacesOfEachPosition()
+        Dim sel = Selection("plane P 0,0,0 0,1,0", "surface H1 1 0,0,0", "surface H2 1 0,0,0", "contour A Contours P 2 1 2 0 1 H1",
+                            "contour B Contours P 2 2 3 0 1 H2", "select A B")
+        Dim n As Short, q() As Double = Nothing, pos0() As Double = Nothing, spacing() As Double = Nothing
+        Dim surfaces As Object = New Object() {Nothing}
+        MainMod.GetContourPositions(sel, MainMod.ContourXYZ.YCONTOUR, n, q, pos0, spacing, True, surfaces)
+        Assert.Equal({1.0, 2.0, 3.0}, q.Skip(1).Take(n))
+        Dim names = Function(k As Integer) String.Join(" ", CType(surfaces(k), Object()).Skip(1).Select(Function(s) CType(s, AMSEntity).Name).OrderBy(Function(s) s))
+        Assert.Equal({"H1", "H1 H2", "H2"}, {names(1), names(2), names(3)})
     End Sub
 
     Private Shared Function Crossings(ByVal ParamArray Points()() As Double) As Double(,)
