@@ -43,8 +43,8 @@ Partial Module MainMod
         Dim PosYPnts As Object
         Dim XPnt As Double
         Dim PosBehavior() As Double
-        Dim YDatum_Renamed As Double
-        Dim ZDatum_Renamed As Double
+        Dim YDatum As Double
+        Dim ZDatum As Double
         Dim SmallOffset As Double
         Dim LargeOffset As Double
         Dim XAxPnts() As Double
@@ -72,8 +72,8 @@ Partial Module MainMod
         Else
             StationSpacing = Val(OptionsDlg.cbStaSpacing.Text)
         End If
-        YDatum_Renamed = Val(OptionsDlg.YCL.Text)
-        ZDatum_Renamed = Val(OptionsDlg.ZBL.Text)
+        YDatum = Val(OptionsDlg.YCL.Text)
+        ZDatum = Val(OptionsDlg.ZBL.Text)
 
         'Get System of Units
         If OptionsDlg._UnitsOpt_0.Checked Then
@@ -236,7 +236,7 @@ Partial Module MainMod
                                 End If
                             End If
                         Next
-                        Heights(iTemp, iPos) = LargeOffset - ZDatum_Renamed
+                        Heights(iTemp, iPos) = LargeOffset - ZDatum
                         If Math.Abs(Heights(iTemp, iPos)) > assignedValue Then
                             assignedValue = Math.Abs(Heights(iTemp, iPos))
                         End If
@@ -282,7 +282,7 @@ Partial Module MainMod
                                 End If
                             End If
                         Next
-                        HalfBreadths(iTemp, iPos) = SmallOffset - YDatum_Renamed
+                        HalfBreadths(iTemp, iPos) = SmallOffset - YDatum
                         If Math.Abs(HalfBreadths(iTemp, iPos)) > assignedValue Then
                             assignedValue = Math.Abs(HalfBreadths(iTemp, iPos))
                         End If
@@ -328,8 +328,8 @@ Partial Module MainMod
                                     End If
                                 End If
                             Next
-                            CurveHeights(iTemp, iPos) = LargeOffset - ZDatum_Renamed
-                            CurveHalfBreadths(iTemp, iPos) = SmallOffset - YDatum_Renamed
+                            CurveHeights(iTemp, iPos) = LargeOffset - ZDatum
+                            CurveHalfBreadths(iTemp, iPos) = SmallOffset - YDatum
                             If Math.Abs(CurveHeights(iTemp, iPos)) > assignedValue Then
                                 assignedValue = Math.Abs(CurveHeights(iTemp, iPos))
                             End If
@@ -414,8 +414,8 @@ Partial Module MainMod
                                     End If
                                 End If
                             Next
-                            CurveHeights(iTemp, iPos) = LargeOffset - ZDatum_Renamed
-                            CurveHalfBreadths(iTemp, iPos) = SmallOffset - YDatum_Renamed
+                            CurveHeights(iTemp, iPos) = LargeOffset - ZDatum
+                            CurveHalfBreadths(iTemp, iPos) = SmallOffset - YDatum
                             If Math.Abs(CurveHeights(iTemp, iPos)) > assignedValue Then
                                 assignedValue = Math.Abs(CurveHeights(iTemp, iPos))
                             End If
@@ -440,13 +440,13 @@ Partial Module MainMod
         ' YPos and ZPos are changed in place. From here on they hold offsets from the datums, not
         ' model coordinates.
         For iPos = 1 To nYPos
-            YPos(iPos) = YPos(iPos) - YDatum_Renamed
+            YPos(iPos) = YPos(iPos) - YDatum
             If Math.Abs(YPos(iPos)) > assignedValue Then
                 assignedValue = Math.Abs(YPos(iPos))
             End If
         Next
         For iPos = 1 To nZPos
-            ZPos(iPos) = ZPos(iPos) - ZDatum_Renamed
+            ZPos(iPos) = ZPos(iPos) - ZDatum
             If Math.Abs(ZPos(iPos)) > assignedValue Then
                 assignedValue = Math.Abs(ZPos(iPos))
             End If

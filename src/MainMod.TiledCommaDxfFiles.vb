@@ -12,9 +12,9 @@ Partial Module MainMod
     Sub WriteStations(ByVal ifid As Short, ByVal MarginStr As String, ByVal ix1 As Short, ByVal ix2 As Short, ByVal StaFmt As String, ByVal ga As String, ByVal gb As String, ByVal bFtIn8ths As Boolean, ByVal Fmt As String)
 
         Dim bPos As Boolean
-        Dim Decimal_Renamed As Short
-        Dim num As Short
-        Dim den As Short
+        Dim eighths As Short
+        Dim feet As Short
+        Dim inches As Short
         Dim s As String
         Dim sPos As String
         Dim sNeg As String
@@ -38,8 +38,8 @@ Partial Module MainMod
             If bFtIn8ths Then
 
                 ' Only the magnitude is passed, so the sign is added separately through sNeg ahead
-                ' of num.
-                FtIn8ths(System.Math.Abs(XPos(i)), num, den, Decimal_Renamed, bPos)
+                ' of feet.
+                FtIn8ths(System.Math.Abs(XPos(i)), feet, inches, eighths, bPos)
 
                 ' A space in place of "+" keeps every feet-inches-eighths cell the same width.
                 If bPos Then
@@ -53,8 +53,8 @@ Partial Module MainMod
                     sNeg = " "
                 End If
 
-                s = sNeg & VB6.Format(num, "##0")
-                Print(ifid, " " & Space(3 - Len(s)) & s & " " & Space(2 - Len(CStr(den))) & CStr(den) & " " & CStr(Decimal_Renamed) & sPos & " ")
+                s = sNeg & VB6.Format(feet, "##0")
+                Print(ifid, " " & Space(3 - Len(s)) & s & " " & Space(2 - Len(CStr(inches))) & CStr(inches) & " " & CStr(eighths) & sPos & " ")
             Else
                 val = VB6.Format(XPos(i), Fmt)
                 val = Space(Len(Fmt) - Len(val)) + val
@@ -84,9 +84,9 @@ Partial Module MainMod
         Dim s As String
         Dim nLenFC As Short
         Dim bPos As Boolean
-        Dim Decimal_Renamed As Short
-        Dim num As Short
-        Dim den As Short
+        Dim eighths As Short
+        Dim feet As Short
+        Dim inches As Short
         Dim s1 As String
         Dim sPos As String
         Dim sNeg As String
@@ -131,7 +131,7 @@ Partial Module MainMod
 
                             If bFtIn8ths Then
 
-                                FtIn8ths(System.Math.Abs(r), num, den, Decimal_Renamed, bPos)
+                                FtIn8ths(System.Math.Abs(r), feet, inches, eighths, bPos)
 
                                 If bPos Then
                                     sPos = "+"
@@ -144,8 +144,8 @@ Partial Module MainMod
                                     sNeg = " "
                                 End If
 
-                                s1 = sNeg & VB6.Format(num, "##0")
-                                Print(ifid, " " & Space(3 - Len(s1)) & s1 & " " & Space(2 - Len(CStr(den))) & CStr(den) & " " & CStr(Decimal_Renamed) & sPos & " ")
+                                s1 = sNeg & VB6.Format(feet, "##0")
+                                Print(ifid, " " & Space(3 - Len(s1)) & s1 & " " & Space(2 - Len(CStr(inches))) & CStr(inches) & " " & CStr(eighths) & sPos & " ")
                             Else
                                 s = VB6.Format(r, Fmt)
                                 s = Space(Len(Fmt) - Len(s)) + s
@@ -175,7 +175,7 @@ Partial Module MainMod
                     If lc Then
 
                         If bFtIn8ths Then
-                            FtIn8ths(System.Math.Abs(c), num, den, Decimal_Renamed, bPos)
+                            FtIn8ths(System.Math.Abs(c), feet, inches, eighths, bPos)
                             If bPos Then
                                 sPos = "+"
                             Else
@@ -186,8 +186,8 @@ Partial Module MainMod
                             Else
                                 sNeg = " "
                             End If
-                            s1 = sNeg & VB6.Format(num, "##0")
-                            PrintLine(ifid, MarginStr & fc & Space(3 - Len(s1)) & s1 & " " & Space(2 - Len(CStr(den))) & CStr(den) & " " & CStr(Decimal_Renamed) & sPos + lSp)
+                            s1 = sNeg & VB6.Format(feet, "##0")
+                            PrintLine(ifid, MarginStr & fc & Space(3 - Len(s1)) & s1 & " " & Space(2 - Len(CStr(inches))) & CStr(inches) & " " & CStr(eighths) & sPos + lSp)
                         Else
                             s = VB6.Format(c, Fmt)
                             s = Space(Len(Fmt) - Len(s)) + s

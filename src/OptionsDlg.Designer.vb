@@ -51,7 +51,7 @@ Partial Class OptionsDlg
 	Public WithEvents _UnitsOpt_0 As System.Windows.Forms.RadioButton
 	Public WithEvents Frame1 As System.Windows.Forms.GroupBox
 	Public WithEvents IDMsg As System.Windows.Forms.TextBox
-	Public WithEvents CancelButton_Renamed As System.Windows.Forms.Button
+	Public WithEvents CancelBtn As System.Windows.Forms.Button
 	Public WithEvents OKButton As System.Windows.Forms.Button
 	Public WithEvents Label6 As System.Windows.Forms.Label
 	Public WithEvents Label5 As System.Windows.Forms.Label
@@ -115,7 +115,7 @@ Partial Class OptionsDlg
         Me._UnitsOpt_1 = New System.Windows.Forms.RadioButton
         Me._UnitsOpt_0 = New System.Windows.Forms.RadioButton
         Me.IDMsg = New System.Windows.Forms.TextBox
-        Me.CancelButton_Renamed = New System.Windows.Forms.Button
+        Me.CancelBtn = New System.Windows.Forms.Button
         Me.OKButton = New System.Windows.Forms.Button
         Me.Label6 = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
@@ -629,19 +629,19 @@ Partial Class OptionsDlg
         Me.IDMsg.Size = New System.Drawing.Size(503, 20)
         Me.IDMsg.TabIndex = 3
         '
-        'CancelButton_Renamed
+        'CancelBtn
         '
-        Me.CancelButton_Renamed.BackColor = System.Drawing.SystemColors.Control
-        Me.CancelButton_Renamed.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CancelButton_Renamed.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CancelButton_Renamed.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CancelButton_Renamed.Location = New System.Drawing.Point(242, 645)
-        Me.CancelButton_Renamed.Name = "CancelButton_Renamed"
-        Me.CancelButton_Renamed.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.CancelButton_Renamed.Size = New System.Drawing.Size(81, 25)
-        Me.CancelButton_Renamed.TabIndex = 1
-        Me.CancelButton_Renamed.Text = "Cancel"
-        Me.CancelButton_Renamed.UseVisualStyleBackColor = False
+        Me.CancelBtn.BackColor = System.Drawing.SystemColors.Control
+        Me.CancelBtn.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CancelBtn.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CancelBtn.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CancelBtn.Location = New System.Drawing.Point(242, 645)
+        Me.CancelBtn.Name = "CancelBtn"
+        Me.CancelBtn.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CancelBtn.Size = New System.Drawing.Size(81, 25)
+        Me.CancelBtn.TabIndex = 1
+        Me.CancelBtn.Text = "Cancel"
+        Me.CancelBtn.UseVisualStyleBackColor = False
         '
         'OKButton
         '
@@ -815,7 +815,7 @@ Partial Class OptionsDlg
         Me.Controls.Add(Me.XPosSta0)
         Me.Controls.Add(Me.Frame1)
         Me.Controls.Add(Me.IDMsg)
-        Me.Controls.Add(Me.CancelButton_Renamed)
+        Me.Controls.Add(Me.CancelBtn)
         Me.Controls.Add(Me.OKButton)
         Me.Controls.Add(Me.Label6)
         Me.Controls.Add(Me.Label5)

@@ -73,7 +73,7 @@ Friend Class OptionsDlg
     ''' <summary>
     ''' End stops the whole application, not just this dialog, so Cancel exits the export entirely.
     ''' </summary>
-    Private Sub CancelButton_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButton_Renamed.Click
+    Private Sub CancelBtn_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelBtn.Click
         End
 	End Sub
 	

@@ -43,7 +43,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub About_ShowsTitleVersionAndPicture()
-        Dim shown = Program(Sample(), "click:CmdAbout", "about", "show:OKButton.Visible", "click:CancelButton_Renamed")
+        Dim shown = Program(Sample(), "click:CmdAbout", "about", "show:OKButton.Visible", "click:CancelBtn")
         Assert.Equal({"ABOUT: About Export Offset Table Macro | Version 2.1.3 | {Width=32, Height=32}", "OKButton.Visible=True", ""}, Lines(shown))
     End Sub
 

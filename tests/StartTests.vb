@@ -8,7 +8,7 @@ Public Class StartTests
                             "show:cbXSta0.Visible", "show:YCL.Text", "show:ZBL.Text", "show:_UnitsOpt_0.Checked",
                             "show:_OffsetsToOpt_0.Checked", "show:IncX.Checked", "show:_OutputOpt_0.Checked",
                             "show:CurveList.Items.Count", "show:CurveList.Items.0.Text", "show:CurveList.Items.0.SubItems.1.Text",
-                            "show:ThickWidth.Text", "show:ThinWidth.Text", "click:CancelButton_Renamed")
+                            "show:ThickWidth.Text", "show:ThinWidth.Text", "click:CancelBtn")
         Assert.Equal({"XPosSta0.Text=0", "StationSpacing.Text=10", "XPosSta0.Visible=True", "cbXSta0.Visible=False",
                       "YCL.Text=0", "ZBL.Text=0", "_UnitsOpt_0.Checked=True", "_OffsetsToOpt_0.Checked=True",
                       "IncX.Checked=True", "_OutputOpt_0.Checked=True", "CurveList.Items.Count=1",
