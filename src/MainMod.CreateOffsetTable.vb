@@ -13,7 +13,7 @@ Partial Module MainMod
         maApp.Interactive = False
         On Error GoTo MacroErr
 
-        Dim Lessthan As Boolean
+        Dim bRunEnd As Boolean
         Dim ObjTable As Object
         Dim Coords As Object
         Dim RealNums() As Double
@@ -21,34 +21,30 @@ Partial Module MainMod
         Dim CrossPts(,) As Double
         Dim CurveTable As Object
         Dim iTemp As Short
-        Dim iAxis As Short
+        Dim iCoordPt As Short
         Dim iPos As Short
-        Dim assignedValue As Double
+        Dim MaxOffset As Double
         Dim NumStr As String
-        Dim SmallInt As Short
+        Dim iPt As Short
         Dim nCntr As Short
         Dim iCurve As Short
         Dim nPosCnt As Short
         Dim NumCrossings As Short
         Dim CurveCnt As Short
-        Dim LargeInt As Short
+        Dim nPts As Short
         Dim Contour(,) As Double
         Dim maEntity As AMSEntity
-        Dim StringHold As String
         Dim PosStations As Object
-        Dim X() As Double
-        Dim Verif As Object
         Dim Values As Object
-        Dim PosXPnts As Object
-        Dim PosYPnts As Object
+        Dim RunYPnts As Object
+        Dim RunZPnts As Object
         Dim XPnt As Double
-        Dim PosBehavior() As Double
         Dim YDatum As Double
         Dim ZDatum As Double
-        Dim SmallOffset As Double
-        Dim LargeOffset As Double
-        Dim XAxPnts() As Double
-        Dim YAxPnts() As Double
+        Dim WidestY As Double
+        Dim LowestZ As Double
+        Dim YPnts() As Double
+        Dim ZPnts() As Double
 
         'Set label strings
         If nCurveObjs > 0 Then
@@ -98,8 +94,6 @@ Partial Module MainMod
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         maViews = maModel.Views
         maViews.SuppressErrorView = True
-        ReDim PosBehavior(3)
-        ReDim X(2)
         ReDim Table(3, 1)
         ' Slots 1 to 4 are filled before being written to FixedReals. Slot 0 stays 0.
         ReDim RealNums(4)
@@ -109,7 +103,7 @@ Partial Module MainMod
         ' Example: 3 buttocks, 4 waterlines, 2 curves and 10 stations give (3+4+2)*2*10 + 2*10 =
         ' 200. The Short arithmetic raises an overflow error, caught by MacroErr, if any step
         ' passes 32767.
-        ProgressDlg.ProgressBar1.Maximum = ((CShort(nYPos) + CShort(nZPos) + CShort(nCurveObjs)) * 2 * nXPos) + (CShort(nCurveObjs) * CShort(nXPos))
+        ProgressDlg.ProgressBar1.Maximum = ((nYPos + nZPos + nCurveObjs) * 2 * nXPos) + (nCurveObjs * nXPos)
         ProgressDlg.ProgressBar1.Value = 0
         CancelMacro = False
         ProgressDlg.Show()
@@ -131,71 +125,70 @@ Partial Module MainMod
             ReDim CurveHeights(nXPos, nCurveObjs)
             ReDim CurveOffsetsEmpty(nXPos, nCurveObjs)
         End If
-        assignedValue = 0
+        MaxOffset = 0
         For iTemp = 1 To nXPos
-            ' assignedValue tracks the largest absolute value that will be printed. It sets how
+            ' MaxOffset tracks the largest absolute value that will be printed. It sets how
             ' many integer digits the number format allows.
-            If Math.Abs(XPos(iTemp)) > assignedValue Then
-                assignedValue = Math.Abs(XPos(iTemp))
+            If Math.Abs(XPos(iTemp)) > MaxOffset Then
+                MaxOffset = Math.Abs(XPos(iTemp))
             End If
             ReDim PosStations(1)
             nPosCnt = 0
             For Each maEntity In SelectedObjects
                 With maEntity
-                    StringHold = .Class
-                    If StringHold = "Contour" Then
+                    If .Class = "Contour" Then
                         ' Only XYZ contours are used. Any other selected entity is skipped.
                         If .IsContourXYZ = SWAContourType.XYZ Then
                             Coords = .Table
-                            LargeInt = UBound(Coords, 3)
-                            iAxis = 1
+                            nPts = UBound(Coords, 3)
+                            iCoordPt = 1
                             Do
                                 ' A 0 in the first row marks the first point of a run. Rows 2, 3
                                 ' and 4 hold X, Y and Z. Only runs whose first X is within 0.0001
                                 ' of this station are kept.
-                                If Coords(1, 0, iAxis) = 0 Then
-                                    XPnt = Coords(2, 0, iAxis)
+                                If Coords(1, 0, iCoordPt) = 0 Then
+                                    XPnt = Coords(2, 0, iCoordPt)
                                     If Math.Abs(XPos(iTemp) - XPnt) < 0.0001 Then
                                         nPosCnt = nPosCnt + 1
                                         ' PosStations holds pairs from index 1: odd slots hold the
                                         ' Y values of a run and even slots its Z values. Slot 0 is
                                         ' unused.
                                         ReDim Preserve PosStations(2 * nPosCnt)
-                                        ReDim XAxPnts(1)
-                                        ReDim YAxPnts(1)
+                                        ReDim YPnts(1)
+                                        ReDim ZPnts(1)
                                         nCntr = 0
                                         ' Gathers the Y and Z of this run, starting with its first
                                         ' point, until the next run start or the last index. A run
                                         ' start is left for the outer loop to pick up.
                                         Do
                                             nCntr = nCntr + 1
-                                            ReDim Preserve XAxPnts(nCntr)
-                                            ReDim Preserve YAxPnts(nCntr)
-                                            XAxPnts(nCntr) = Coords(3, 0, iAxis)
-                                            YAxPnts(nCntr) = Coords(4, 0, iAxis)
-                                            ' Keeps iAxis from passing LargeInt, so the stop test
+                                            ReDim Preserve YPnts(nCntr)
+                                            ReDim Preserve ZPnts(nCntr)
+                                            YPnts(nCntr) = Coords(3, 0, iCoordPt)
+                                            ZPnts(nCntr) = Coords(4, 0, iCoordPt)
+                                            ' Keeps iCoordPt from passing nPts, so the stop test
                                             ' never indexes past the table.
-                                            If iAxis < LargeInt Then
-                                                iAxis = iAxis + 1
+                                            If iCoordPt < nPts Then
+                                                iCoordPt = iCoordPt + 1
                                             End If
-                                        Loop Until iAxis = LargeInt Or Coords(1, 0, iAxis) = 0
+                                        Loop Until iCoordPt = nPts Or Coords(1, 0, iCoordPt) = 0
                                         'Check if curve ends at end of set of coordinates
-                                        If iAxis = LargeInt And Coords(1, 0, iAxis) > 0 Then
+                                        If iCoordPt = nPts And Coords(1, 0, iCoordPt) > 0 Then
                                             nCntr = nCntr + 1
-                                            ReDim Preserve XAxPnts(nCntr)
-                                            ReDim Preserve YAxPnts(nCntr)
-                                            XAxPnts(nCntr) = Coords(3, 0, iAxis)
-                                            YAxPnts(nCntr) = Coords(4, 0, iAxis)
+                                            ReDim Preserve YPnts(nCntr)
+                                            ReDim Preserve ZPnts(nCntr)
+                                            YPnts(nCntr) = Coords(3, 0, iCoordPt)
+                                            ZPnts(nCntr) = Coords(4, 0, iCoordPt)
                                         End If
-                                        PosStations(2 * nPosCnt - 1) = VB6.CopyArray(XAxPnts)
-                                        PosStations(2 * nPosCnt) = VB6.CopyArray(YAxPnts)
+                                        PosStations(2 * nPosCnt - 1) = VB6.CopyArray(YPnts)
+                                        PosStations(2 * nPosCnt) = VB6.CopyArray(ZPnts)
                                     Else
-                                        iAxis = iAxis + 1
+                                        iCoordPt = iCoordPt + 1
                                     End If
                                 Else
-                                    iAxis = iAxis + 1
+                                    iCoordPt = iCoordPt + 1
                                 End If
-                            Loop Until iAxis = LargeInt
+                            Loop Until iCoordPt = nPts
                         End If
                     End If
                 End With
@@ -208,19 +201,19 @@ Partial Module MainMod
                     NumCrossings = 0
                     ReDim CrossPts(3, 1)
                     For nCntr = 1 To nPosCnt
-                        PosXPnts = PosStations(2 * nCntr - 1)
-                        PosYPnts = PosStations(2 * nCntr)
-                        LargeInt = UBound(PosXPnts)
-                        ReDim Contour(LargeInt, 3)
-                        For SmallInt = 1 To LargeInt
-                            Contour(SmallInt, 1) = XPos(iTemp)
-                            Contour(SmallInt, 2) = PosXPnts(SmallInt)
-                            Contour(SmallInt, 3) = PosYPnts(SmallInt)
+                        RunYPnts = PosStations(2 * nCntr - 1)
+                        RunZPnts = PosStations(2 * nCntr)
+                        nPts = UBound(RunYPnts)
+                        ReDim Contour(nPts, 3)
+                        For iPt = 1 To nPts
+                            Contour(iPt, 1) = XPos(iTemp)
+                            Contour(iPt, 2) = RunYPnts(iPt)
+                            Contour(iPt, 3) = RunZPnts(iPt)
                             ' Column 0 holds each point's Y minus the buttock position. Columns 1
                             ' to 3 hold X, Y and Z.
-                            Contour(SmallInt, 0) = Contour(SmallInt, 2) - YPos(iPos)
-                        Next SmallInt
-                        Call FindCrossings(LargeInt, Contour, NumCrossings, CrossPts)
+                            Contour(iPt, 0) = Contour(iPt, 2) - YPos(iPos)
+                        Next iPt
+                        Call FindCrossings(nPts, Contour, NumCrossings, CrossPts)
                     Next
                     If NumCrossings > 0 Then
                         'have one or more crossings
@@ -229,16 +222,16 @@ Partial Module MainMod
                         ' from the lowest point where the hull meets this buttock.
                         For nCntr = 1 To NumCrossings
                             If nCntr = 1 Then
-                                LargeOffset = CrossPts(3, nCntr)
+                                LowestZ = CrossPts(3, nCntr)
                             Else
-                                If CrossPts(3, nCntr) < LargeOffset Then
-                                    LargeOffset = CrossPts(3, nCntr)
+                                If CrossPts(3, nCntr) < LowestZ Then
+                                    LowestZ = CrossPts(3, nCntr)
                                 End If
                             End If
                         Next
-                        Heights(iTemp, iPos) = LargeOffset - ZDatum
-                        If Math.Abs(Heights(iTemp, iPos)) > assignedValue Then
-                            assignedValue = Math.Abs(Heights(iTemp, iPos))
+                        Heights(iTemp, iPos) = LowestZ - ZDatum
+                        If Math.Abs(Heights(iTemp, iPos)) > MaxOffset Then
+                            MaxOffset = Math.Abs(Heights(iTemp, iPos))
                         End If
                     Else
                         'no crossings
@@ -256,35 +249,35 @@ Partial Module MainMod
                     NumCrossings = 0
                     ReDim CrossPts(3, 1)
                     For nCntr = 1 To nPosCnt
-                        PosXPnts = PosStations(2 * nCntr - 1)
-                        PosYPnts = PosStations(2 * nCntr)
-                        LargeInt = UBound(PosXPnts)
-                        ReDim Contour(LargeInt, 3)
-                        For SmallInt = 1 To LargeInt
-                            Contour(SmallInt, 1) = XPos(iTemp)
-                            Contour(SmallInt, 2) = PosXPnts(SmallInt)
-                            Contour(SmallInt, 3) = PosYPnts(SmallInt)
+                        RunYPnts = PosStations(2 * nCntr - 1)
+                        RunZPnts = PosStations(2 * nCntr)
+                        nPts = UBound(RunYPnts)
+                        ReDim Contour(nPts, 3)
+                        For iPt = 1 To nPts
+                            Contour(iPt, 1) = XPos(iTemp)
+                            Contour(iPt, 2) = RunYPnts(iPt)
+                            Contour(iPt, 3) = RunZPnts(iPt)
                             ' Column 0 holds each point's Z minus the waterline height. The widest
                             ' crossing, the largest Y, becomes the half-breadth.
-                            Contour(SmallInt, 0) = Contour(SmallInt, 3) - ZPos(iPos)
-                        Next SmallInt
-                        Call FindCrossings(LargeInt, Contour, NumCrossings, CrossPts)
+                            Contour(iPt, 0) = Contour(iPt, 3) - ZPos(iPos)
+                        Next iPt
+                        Call FindCrossings(nPts, Contour, NumCrossings, CrossPts)
                     Next nCntr
                     If NumCrossings > 0 Then
                         'have one or more crossings
                         HalfBreadthsEmpty(iTemp, iPos) = False
                         For nCntr = 1 To NumCrossings
                             If nCntr = 1 Then
-                                SmallOffset = CrossPts(2, nCntr)
+                                WidestY = CrossPts(2, nCntr)
                             Else
-                                If CrossPts(2, nCntr) > SmallOffset Then
-                                    SmallOffset = CrossPts(2, nCntr)
+                                If CrossPts(2, nCntr) > WidestY Then
+                                    WidestY = CrossPts(2, nCntr)
                                 End If
                             End If
                         Next
-                        HalfBreadths(iTemp, iPos) = SmallOffset - YDatum
-                        If Math.Abs(HalfBreadths(iTemp, iPos)) > assignedValue Then
-                            assignedValue = Math.Abs(HalfBreadths(iTemp, iPos))
+                        HalfBreadths(iTemp, iPos) = WidestY - YDatum
+                        If Math.Abs(HalfBreadths(iTemp, iPos)) > MaxOffset Then
+                            MaxOffset = Math.Abs(HalfBreadths(iTemp, iPos))
                         End If
                     Else
                         'No crossings
@@ -297,12 +290,11 @@ Partial Module MainMod
             End If
             If nCurveObjs > 0 Then
                 For iPos = 1 To nCurveObjs
-                    StringHold = CurveObjs(iPos).Class
-                    If StringHold = "Curve" Then
+                    If CurveObjs(iPos).Class = "Curve" Then
                         CurveTable = CurveObjs(iPos).Table
-                        LargeInt = UBound(CurveTable, 3) + 1
-                        ReDim Contour(LargeInt, 3)
-                        For nCntr = 1 To LargeInt
+                        nPts = UBound(CurveTable, 3) + 1
+                        ReDim Contour(nPts, 3)
+                        For nCntr = 1 To nPts
                             Contour(nCntr, 1) = CurveTable(1, 0, nCntr - 1)
                             Contour(nCntr, 2) = CurveTable(2, 0, nCntr - 1)
                             Contour(nCntr, 3) = CurveTable(3, 0, nCntr - 1)
@@ -312,29 +304,29 @@ Partial Module MainMod
                         Next
                         NumCrossings = 0
                         ReDim CrossPts(3, 1)
-                        Call FindCrossings(LargeInt, Contour, NumCrossings, CrossPts)
+                        Call FindCrossings(nPts, Contour, NumCrossings, CrossPts)
                         If NumCrossings > 0 Then
                             CurveOffsetsEmpty(iTemp, iPos) = False
                             For nCntr = 1 To NumCrossings
                                 If nCntr = 1 Then
-                                    LargeOffset = CrossPts(3, nCntr)
-                                    SmallOffset = CrossPts(2, nCntr)
+                                    LowestZ = CrossPts(3, nCntr)
+                                    WidestY = CrossPts(2, nCntr)
                                 Else
-                                    If CrossPts(3, nCntr) < LargeOffset Then
-                                        LargeOffset = CrossPts(3, nCntr)
+                                    If CrossPts(3, nCntr) < LowestZ Then
+                                        LowestZ = CrossPts(3, nCntr)
                                     End If
-                                    If CrossPts(2, nCntr) > SmallOffset Then
-                                        SmallOffset = CrossPts(2, nCntr)
+                                    If CrossPts(2, nCntr) > WidestY Then
+                                        WidestY = CrossPts(2, nCntr)
                                     End If
                                 End If
                             Next
-                            CurveHeights(iTemp, iPos) = LargeOffset - ZDatum
-                            CurveHalfBreadths(iTemp, iPos) = SmallOffset - YDatum
-                            If Math.Abs(CurveHeights(iTemp, iPos)) > assignedValue Then
-                                assignedValue = Math.Abs(CurveHeights(iTemp, iPos))
+                            CurveHeights(iTemp, iPos) = LowestZ - ZDatum
+                            CurveHalfBreadths(iTemp, iPos) = WidestY - YDatum
+                            If Math.Abs(CurveHeights(iTemp, iPos)) > MaxOffset Then
+                                MaxOffset = Math.Abs(CurveHeights(iTemp, iPos))
                             End If
-                            If Math.Abs(CurveHalfBreadths(iTemp, iPos)) > assignedValue Then
-                                assignedValue = Math.Abs(CurveHalfBreadths(iTemp, iPos))
+                            If Math.Abs(CurveHalfBreadths(iTemp, iPos)) > MaxOffset Then
+                                MaxOffset = Math.Abs(CurveHalfBreadths(iTemp, iPos))
                             End If
                         Else
                             CurveOffsetsEmpty(iTemp, iPos) = True
@@ -352,11 +344,10 @@ Partial Module MainMod
                         RealNums(2) = ContourIndex(iPos)
                         RealNums(3) = Values(3, 1)
                         RealNums(4) = Values(4, 1)
-                        Verif = VB6.CopyArray(RealNums)
-                        CurveObjs(iPos).FixedReals = Verif
+                        CurveObjs(iPos).FixedReals = VB6.CopyArray(RealNums)
                         ObjTable = CurveObjs(iPos).Table
                         CurveObjs(iPos).FixedReals = Values
-                        LargeInt = UBound(ObjTable, 3)
+                        nPts = UBound(ObjTable, 3)
                         CurveCnt = 0
                         NumCrossings = 0
                         ReDim CrossPts(3, 1)
@@ -373,17 +364,17 @@ Partial Module MainMod
                                 Table(1, iCurve) = ObjTable(2, 0, CurveCnt)
                                 Table(2, iCurve) = ObjTable(3, 0, CurveCnt)
                                 Table(3, iCurve) = ObjTable(4, 0, CurveCnt)
-                                If CurveCnt = LargeInt Then
-                                    Lessthan = True
+                                If CurveCnt = nPts Then
+                                    bRunEnd = True
                                 ElseIf ObjTable(1, 0, CurveCnt + 1) = 0 Then
-                                    Lessthan = True
+                                    bRunEnd = True
                                 Else
-                                    Lessthan = False
+                                    bRunEnd = False
                                 End If
-                            Loop Until Lessthan
+                            Loop Until bRunEnd
                             ' A run of a single point is padded with a copy shifted by TOLERANCE
                             ' in X, so FindCrossings is always given at least two points per run.
-                            If Lessthan And iCurve = 1 Then
+                            If bRunEnd And iCurve = 1 Then
                                 iCurve = 2
                                 ReDim Preserve Table(3, 2)
                                 Table(1, 2) = Table(1, 1) + TOLERANCE
@@ -398,29 +389,29 @@ Partial Module MainMod
                                 Contour(nCntr, 0) = Contour(nCntr, 1) - XPos(iTemp)
                             Next
                             Call FindCrossings(iCurve, Contour, NumCrossings, CrossPts)
-                        Loop Until CurveCnt = LargeInt
+                        Loop Until CurveCnt = nPts
                         If NumCrossings > 0 Then
                             CurveOffsetsEmpty(iTemp, iPos) = False
                             For nCntr = 1 To NumCrossings
                                 If nCntr = 1 Then
-                                    LargeOffset = CrossPts(3, nCntr)
-                                    SmallOffset = CrossPts(2, nCntr)
+                                    LowestZ = CrossPts(3, nCntr)
+                                    WidestY = CrossPts(2, nCntr)
                                 Else
-                                    If CrossPts(3, nCntr) < LargeOffset Then
-                                        LargeOffset = CrossPts(3, nCntr)
+                                    If CrossPts(3, nCntr) < LowestZ Then
+                                        LowestZ = CrossPts(3, nCntr)
                                     End If
-                                    If CrossPts(2, nCntr) > SmallOffset Then
-                                        SmallOffset = CrossPts(2, nCntr)
+                                    If CrossPts(2, nCntr) > WidestY Then
+                                        WidestY = CrossPts(2, nCntr)
                                     End If
                                 End If
                             Next
-                            CurveHeights(iTemp, iPos) = LargeOffset - ZDatum
-                            CurveHalfBreadths(iTemp, iPos) = SmallOffset - YDatum
-                            If Math.Abs(CurveHeights(iTemp, iPos)) > assignedValue Then
-                                assignedValue = Math.Abs(CurveHeights(iTemp, iPos))
+                            CurveHeights(iTemp, iPos) = LowestZ - ZDatum
+                            CurveHalfBreadths(iTemp, iPos) = WidestY - YDatum
+                            If Math.Abs(CurveHeights(iTemp, iPos)) > MaxOffset Then
+                                MaxOffset = Math.Abs(CurveHeights(iTemp, iPos))
                             End If
-                            If Math.Abs(CurveHalfBreadths(iTemp, iPos)) > assignedValue Then
-                                assignedValue = Math.Abs(CurveHalfBreadths(iTemp, iPos))
+                            If Math.Abs(CurveHalfBreadths(iTemp, iPos)) > MaxOffset Then
+                                MaxOffset = Math.Abs(CurveHalfBreadths(iTemp, iPos))
                             End If
                         Else
                             CurveOffsetsEmpty(iTemp, iPos) = True
@@ -441,19 +432,19 @@ Partial Module MainMod
         ' model coordinates.
         For iPos = 1 To nYPos
             YPos(iPos) = YPos(iPos) - YDatum
-            If Math.Abs(YPos(iPos)) > assignedValue Then
-                assignedValue = Math.Abs(YPos(iPos))
+            If Math.Abs(YPos(iPos)) > MaxOffset Then
+                MaxOffset = Math.Abs(YPos(iPos))
             End If
         Next
         For iPos = 1 To nZPos
             ZPos(iPos) = ZPos(iPos) - ZDatum
-            If Math.Abs(ZPos(iPos)) > assignedValue Then
-                assignedValue = Math.Abs(ZPos(iPos))
+            If Math.Abs(ZPos(iPos)) > MaxOffset Then
+                MaxOffset = Math.Abs(ZPos(iPos))
             End If
         Next
 
         'Determine how many digits before the decimal
-        NumStr = assignedValue
+        NumStr = MaxOffset
         ' Example: 123.456 gives "123.456", the point is at position 4, so there are 3 digits and
         ' the format is "###0.000". With no point, as in "12", the whole length is used.
         nCntr = InStr(NumStr, ".")
