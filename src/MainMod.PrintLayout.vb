@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports System.Drawing.Printing
-Imports Microsoft.VisualBasic.PowerPacks.Printing.Compatibility
 Partial Module MainMod
 #Region "Print Preview Routines"
 
@@ -13,15 +12,11 @@ Partial Module MainMod
     End Enum
 
     Private Sub printDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles printDocument1.BeginPrint
-        Dim PrintDialog As Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer = New Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer()
         Dim UnitsInches As Boolean
-        Dim ID As String
         Dim g As Graphics
         Dim AvailHeight As Integer
         Dim l As Short, j As Short
-        Dim w As Double, Col1Width1 As Double, Col1Width2 As Double, Col2Width1 As Double
-        Dim w1 As Double
-        Dim X As Double, MaxX As Double, ConvXToString As String
+        Dim w As Double, LabelWidth As Double, ValueWidth As Double
         Dim Msg As String
 
         ' Reset on every print job so each preview or print starts on page 1 with the first table.
@@ -91,12 +86,12 @@ Partial Module MainMod
             If Not UnitsInches Then Msg = VB.LTrim(Msg)
             Msg = "Buttock " + Msg
             w = g.MeasureString(Msg, font10).Width
-            ' The first buttock seeds the maximum; with no buttocks Col1Width1 keeps its initial
+            ' The first buttock seeds the maximum; with no buttocks LabelWidth keeps its initial
             ' 0.
             If l = 1 Then
-                Col1Width1 = w
+                LabelWidth = w
             Else
-                If w > Col1Width1 Then Col1Width1 = w
+                If w > LabelWidth Then LabelWidth = w
             End If
         Next l
         For l = 1 To nZPos
@@ -104,24 +99,23 @@ Partial Module MainMod
             If Not UnitsInches Then Msg = VB.LTrim(Msg)
             Msg = "WL " + Msg
             w = g.MeasureString(Msg, font10).Width
-            If w > Col1Width1 Then Col1Width1 = w
+            If w > LabelWidth Then LabelWidth = w
         Next l
         For l = 1 To nCurveObjs
             w = g.MeasureString(CurveLabel(l), font10).Width
-            If w > Col1Width1 Then Col1Width1 = w
+            If w > LabelWidth Then LabelWidth = w
         Next l
-        Col2Width = Col1Width1 + 9 'add margins
+        Col2Width = LabelWidth + 9 'add margins
 
         ''Find minimum column width
         For l = 1 To nXPos 'find widest body station and half-breadth offset
-            ConvXToString = OffsetString(XPos(l), UnitsInches)
             ' Station labels are always trimmed, whatever the units.
-            Msg = VB.LTrim(ConvXToString)
+            Msg = VB.LTrim(OffsetString(XPos(l), UnitsInches))
             w = g.MeasureString(Msg, font10).Width
             If l = 1 Then
-                Col1Width2 = w
+                ValueWidth = w
             Else
-                If w > Col1Width2 Then Col1Width2 = w
+                If w > ValueWidth Then ValueWidth = w
             End If
         Next l
         For j = 1 To nYPos
@@ -130,7 +124,7 @@ Partial Module MainMod
                     Msg = OffsetString(Heights(l, j), UnitsInches)
                     If Not UnitsInches Then Msg = VB.LTrim(Msg)
                     w = g.MeasureString(Msg, font10).Width
-                    If w > Col1Width2 Then Col1Width2 = w
+                    If w > ValueWidth Then ValueWidth = w
                 End If
             Next l
         Next j
@@ -141,7 +135,7 @@ Partial Module MainMod
                     Msg = OffsetString(HalfBreadths(l, j), UnitsInches)
                     If Not UnitsInches Then Msg = VB.LTrim(Msg)
                     w = g.MeasureString(Msg, font10).Width
-                    If w > Col1Width2 Then Col1Width2 = w
+                    If w > ValueWidth Then ValueWidth = w
                 End If
             Next l
         Next j
@@ -154,16 +148,16 @@ Partial Module MainMod
                     Msg = OffsetString(CurveHeights(l, j), UnitsInches)
                     If Not UnitsInches Then Msg = VB.LTrim(Msg)
                     w = g.MeasureString(Msg, font10).Width
-                    If w > Col1Width2 Then Col1Width2 = w
+                    If w > ValueWidth Then ValueWidth = w
                     Msg = OffsetString(CurveHalfBreadths(l, j), UnitsInches)
                     If Not UnitsInches Then Msg = VB.LTrim(Msg)
                     w = g.MeasureString(Msg, font10).Width
-                    If w > Col1Width2 Then Col1Width2 = w
+                    If w > ValueWidth Then ValueWidth = w
                 End If
             Next l
         Next j
 
-        ColnWidth = Col1Width2 + 9 'add for margins
+        ColnWidth = ValueWidth + 9 'add for margins
         ' Each curve object takes two rows, one for its height and one for its half breadth.
         FullTableHeight = ColHeaderHeight + (nYPos + nZPos + 2 * nCurveObjs) * RowHeight
         FullTableWidth = Col1Width + Col2Width + nXPos * ColnWidth

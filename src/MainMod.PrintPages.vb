@@ -129,7 +129,7 @@ Partial Module MainMod
 
         Dim ThickWidth, ThinWidth As Single
         Dim pxFrom, pxTo, pyFrom, pyTo As Single
-        Dim Brush2 As Pen
+        Dim ThinPen As Pen
         Dim ThickPen As Pen
         Dim VertLineX As Short
         Dim LastRowNum As Short
@@ -184,7 +184,7 @@ Partial Module MainMod
         pyTo = TableTop + TableHeight
         e.Graphics.DrawLine(ThickPen, pxFrom, pyFrom, pxTo, pyTo)
         ThinWidth = VB.Val(OptionsDlg.ThinWidth.Text)
-        Brush2 = New Pen(Color.Black, ThinWidth)
+        ThinPen = New Pen(Color.Black, ThinWidth)
         ' Gives LastX - FirstX thin lines between station columns, e.g. 7 for stations 9 to 16.
         ' The line after the last column is the thick outer border.
         For VertLineX = FirstX To (LastX - 1)
@@ -192,7 +192,7 @@ Partial Module MainMod
             pyFrom = TableTop
             pxTo = pxFrom
             pyTo = TableTop + TableHeight
-            e.Graphics.DrawLine(Brush2, pxFrom, pyFrom, pxTo, pyTo)
+            e.Graphics.DrawLine(ThinPen, pxFrom, pyFrom, pxTo, pyTo)
         Next VertLineX
 
         ' Interior horizontal lines are one fewer than the rows in the block. A single table has
@@ -214,10 +214,10 @@ Partial Module MainMod
             pyFrom = TableTop + ColHeaderHeight + VertLineX * RowHeight
             pxTo = TableLeft + TableWidth
             pyTo = pyFrom
-            e.Graphics.DrawLine(Brush2, pxFrom, pyFrom, pxTo, pyTo)
+            e.Graphics.DrawLine(ThinPen, pxFrom, pyFrom, pxTo, pyTo)
 MainCont:
         Next VertLineX
-        ThickPen.Dispose() : Brush2.Dispose()
+        ThickPen.Dispose() : ThinPen.Dispose()
 
     End Sub
 
@@ -276,8 +276,8 @@ MainCont:
         Dim dStation As Double
         Dim startval, iIncr As Integer
         Dim EndValue As Integer
-        Dim ReverseText As Boolean
-        ReverseText = OptionsDlg._UnitsOpt_1.Checked
+        Dim bFtIn8ths As Boolean
+        bFtIn8ths = OptionsDlg._UnitsOpt_1.Checked
         TextString = "Stations"
         X = TableLeft + 0.5 * (Col1Width + Col2Width - e.Graphics.MeasureString(TextString, font10).Width)
         Y = TableTop + 0.5 * (RowHeight - e.Graphics.MeasureString(TextString, font10).Height)
@@ -313,7 +313,7 @@ MainCont:
         Col = -1
         For i = startval To EndValue Step iIncr
             Col = Col + 1
-            OutStr = OffsetString(XPos(i), ReverseText)
+            OutStr = OffsetString(XPos(i), bFtIn8ths)
             OutStr = LTrim(OutStr)
             X = TableLeft + Col1Width + Col2Width + Col * ColnWidth + 0.5 * (ColnWidth - e.Graphics.MeasureString(OutStr, font10).Width)
             e.Graphics.DrawString(OutStr, font10, Brush, X, Y)
@@ -324,8 +324,8 @@ MainCont:
     Public Function PrintHeights(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByRef TableLeft As Double, ByRef TableTop As Double, ByRef Col1Width As Double, ByRef Col2Width As Double, ByRef ColnWidth As Double, ByRef RowHeight As Double, ByRef FirstX As Short, ByRef LastX As Short) As Boolean
 
         Dim Brush As Brush = Brushes.Black
-        Dim ReverseText As Boolean
-        ReverseText = OptionsDlg._UnitsOpt_1.Checked
+        Dim bFtIn8ths As Boolean
+        bFtIn8ths = OptionsDlg._UnitsOpt_1.Checked
         Dim i, j As Short, jstart, jend As Integer
         Dim Col, jIncr As Integer
         Dim OutStr As String, TextStr As String
@@ -344,8 +344,8 @@ MainCont:
             jIncr = -1
         End If
         For j = 1 To nYPos
-            OutStr = OffsetString(YPos(j), ReverseText)
-            If Not ReverseText Then
+            OutStr = OffsetString(YPos(j), bFtIn8ths)
+            If Not bFtIn8ths Then
                 OutStr = LTrim(OutStr)
             End If
             TextStr = "Buttock " & OutStr
@@ -358,10 +358,10 @@ MainCont:
                 ' Cells flagged empty stay blank, but they still advance the column and the
                 ' progress bar.
                 If Not HeightsEmpty(i, j) Then
-                    OutStr = OffsetString(Heights(i, j), ReverseText)
-                    ' With ReverseText the value is left-aligned 4.5 in from the column's left
+                    OutStr = OffsetString(Heights(i, j), bFtIn8ths)
+                    ' With bFtIn8ths the value is left-aligned 4.5 in from the column's left
                     ' edge. Otherwise it is trimmed and right-aligned 4.5 in from the right edge.
-                    If ReverseText Then
+                    If bFtIn8ths Then
                         X = TableLeft + Col1Width + Col2Width + Col * ColnWidth + 4.5
                     Else
                         OutStr = LTrim(OutStr)
@@ -393,8 +393,8 @@ MainCont:
             For i = jstart To jend Step jIncr
                 Col = Col + 1
                 If Not CurveOffsetsEmpty(i, j) Then
-                    OutStr = OffsetString(CurveHeights(i, j), ReverseText)
-                    If ReverseText Then
+                    OutStr = OffsetString(CurveHeights(i, j), bFtIn8ths)
+                    If bFtIn8ths Then
                         X = TableLeft + Col1Width + Col2Width + Col * ColnWidth + 4.5
                     Else
                         OutStr = LTrim(OutStr)
@@ -423,8 +423,8 @@ MainCont:
         Dim TextStr, OutStr As String
         Dim X, Y, YOffset As Double
         Dim Brush As Brush = Brushes.Black
-        Dim ReverseText As Boolean
-        ReverseText = OptionsDlg._UnitsOpt_1.Checked
+        Dim bFtIn8ths As Boolean
+        bFtIn8ths = OptionsDlg._UnitsOpt_1.Checked
 
         ' YOffset here counts rows. With one table the half-breadths start below the heights block
         ' of nYPos + nCurveObjs rows.
@@ -444,8 +444,8 @@ MainCont:
             jIncr = -1
         End If
         For j = 1 To nZPos
-            OutStr = OffsetString(ZPos(j), ReverseText)
-            If Not ReverseText Then
+            OutStr = OffsetString(ZPos(j), bFtIn8ths)
+            If Not bFtIn8ths Then
                 OutStr = LTrim(OutStr)
             End If
             TextStr = "WL " & OutStr
@@ -457,8 +457,8 @@ MainCont:
             For i = jstart To jend Step jIncr
                 Col = Col + 1
                 If Not HalfBreadthsEmpty(i, j) Then
-                    OutStr = OffsetString(HalfBreadths(i, j), ReverseText)
-                    If ReverseText Then
+                    OutStr = OffsetString(HalfBreadths(i, j), bFtIn8ths)
+                    If bFtIn8ths Then
                         X = TableLeft + Col1Width + Col2Width + Col * ColnWidth + 4.5
                     Else
                         OutStr = LTrim(OutStr)
@@ -484,8 +484,8 @@ MainCont:
             For i = jstart To jend Step jIncr
                 Col = Col + 1
                 If Not CurveOffsetsEmpty(i, j) Then
-                    OutStr = OffsetString(CurveHalfBreadths(i, j), ReverseText)
-                    If ReverseText Then
+                    OutStr = OffsetString(CurveHalfBreadths(i, j), bFtIn8ths)
+                    If bFtIn8ths Then
                         X = TableLeft + Col1Width + Col2Width + Col * ColnWidth + 4.5
                     Else
                         OutStr = LTrim(OutStr)

@@ -1,6 +1,5 @@
 ' Stand-in for the members of the Visual Basic 6 compatibility library that the program calls
-' (VB6.Format, VB6.CopyArray, RadioButtonArray) and for PowerPacks' Printer, neither of which
-' is on this machine.
+' (VB6.Format, VB6.CopyArray, RadioButtonArray), which is not on this machine.
 Imports System.ComponentModel
 
 Namespace Microsoft.VisualBasic.Compatibility.VB6
@@ -55,14 +54,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
 
-    End Class
-
-End Namespace
-
-Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
-
-    ''' <summary>Plain stand-in: the program only creates it.</summary>
-    Public Class Printer
     End Class
 
 End Namespace
