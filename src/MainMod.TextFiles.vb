@@ -4,8 +4,6 @@ Imports Microsoft.Office.Interop
 Imports SWAdvMod
 Imports Microsoft.Office.Interop.Excel
 Imports System.Math
-Imports msxl = Microsoft.Office.Interop.Excel
-Imports VBpp = Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
 
 
 Partial Module MainMod
@@ -17,10 +15,10 @@ Partial Module MainMod
     Sub SaveTextFile()
 
         Dim i As Short, j As Short, k As Short
-        Dim bFt_In_8ths As Boolean, bColOpt As Boolean
+        Dim bColOpt As Boolean
         Dim bFirstCol As Boolean, nx1 As Short, nx2 As Short, inc As Short, iStrLen As Short
         Dim iPrintId As Short, nBuks As Short
-        Dim nLen1 As Short, nLen2 As Short, str1 As String, nWLs As Double
+        Dim nLen1 As Short, str1 As String, nWLs As Double
 
         bColOpt = OptionsDlg._UnitsOpt_1.Checked
         For i = 1 To nYPos
@@ -94,7 +92,6 @@ Partial Module MainMod
         ' j + 4, and each station cell is nBuks + 2 (padding, value, "|"). For example j = 11,
         ' nBuks = 7 and 10 stations give 15 + 90 = 105.
         nLen1 = j + 4 + nXPos * (nBuks + 2)
-        nLen2 = 6 + 2 * nYPos + 2 * nCurveObjs
 
         Dim aFile As String
         aFile = OptionsDlg.SaveFileDialog1.FileName
@@ -249,23 +246,19 @@ done:
         End If
     End Function
     Sub SaveFanfoldTextFile()
-        Dim PosFmt As String, PageNo As String, _
-        TitleStr As String, bOutOfPlane As Boolean, _
+        Dim bOutOfPlane As Boolean, _
         HeaderStr As String, DefaultFmt As String, _
-        PrintFmt As String, FltFmt As String, Margin As Short, _
-        MarginStr As String, PageStr As String, nStationsPerPage As Short
-        Dim Startx As Short, Endx As Short, i As Short, SName As String, bShowX As Boolean, j As Short
-        Dim iPrintId As Short, PrintStr As String, nAttr As Short, bFirstY As Boolean, bDone As Boolean
-        Dim bColOpt As Boolean, Pos As Double, bOpenFile As Boolean
-        Dim offsetwidth As Short, xwidth As Short, offsetfmt As String, xfmt As String, bTabstops As Boolean
-        Dim Prefix As String, Suffix As String
-        Dim FormStr As String, iPos As Short
-        Dim label1 As String, label2 As String, label3 As String, label4 As String
+        PrintFmt As String, Margin As Short, _
+        MarginStr As String, nStationsPerPage As Short
+        Dim Startx As Short, Endx As Short, i As Short, j As Short
+        Dim iPrintId As Short, nAttr As Short, bFirstY As Boolean, bDone As Boolean
+        Dim bColOpt As Boolean, Pos As Double
+        Dim offsetwidth As Short, offsetfmt As String, xfmt As String
+        Dim Prefix As String
+        Dim label1 As String, label3 As String, label4 As String
         Dim nStationClmWidth As Short, Page As Short, Pages As Short
-        Dim _Units As Short, _Offsets As Short
 
         bColOpt = OptionsDlg._UnitsOpt_1.Checked 'true=ft/in/8ths, false = decimal ft
-        bOpenFile = False
         If bColOpt Then
             DefaultFmt = "##0 #0 0!"
         Else
@@ -274,10 +267,10 @@ done:
         'label
         Margin = 8 : label1 = Space(Margin) 'width of "station" column
         offsetfmt = DefaultFmt : xfmt = "##0.000"
-        offsetwidth = Len(offsetfmt) : xwidth = offsetwidth
+        offsetwidth = Len(offsetfmt)
         PrintFmt = " " & DefaultFmt & " "
         nStationClmWidth = Len(PrintFmt)
-        label2 = " " : label3 = " " : label4 = " "
+        label3 = " " : label4 = " "
         If bColOpt Then
             ' In feet-inches mode the station column is 11 wide. The 7-wide X format gets CInt(4 /
             ' 2) = 2 spaces before it and 11 - 2 - 7 = 2 after it.
@@ -305,7 +298,6 @@ done:
             If Endx > nXPos Then Endx = nXPos
             ' With DecX the pages run from the last station down; the writers step the same way.
             If OptionsDlg.DecX.Checked Then Startx = nXPos + 1 - Startx : Endx = nXPos + 1 - Endx
-            bTabstops = False
             ' Str puts a leading space before a positive number, so the header reads "page 1A".
             ' Sheet A holds heights and sheet B holds half-breadths for the same stations.
             Prefix = Str(Page) & "A"

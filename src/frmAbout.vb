@@ -48,7 +48,6 @@ Friend Class frmAbout
 		' Shell failures and errors raised inside GetKeyValue also land on the message below.
 		On Error GoTo SysInfoErr
 		
-		Dim rc As Boolean
 		Dim SysInfoPath As String
 		
 		'Try To Get System Info Program Path\Name From Registry...
@@ -81,7 +80,6 @@ SysInfoErr:
 		Dim i As Integer
 		Dim rc As Integer
 		Dim hKey As Integer
-		Dim hDepth As Integer
 		Dim KeyValType As Integer
 		Dim tmpVal As String
 		Dim KeyValSize As Integer
