@@ -123,8 +123,8 @@ Friend Class OptionsDlg
 
         OkClicked = True
         ' Line widths are persisted only once the export actually proceeds.
-        SaveSetting("ExportOffsetFile", "Printer Settings", "Thick Width", ThickWidth.Text)
-        SaveSetting("ExportOffsetFile", "Printer Settings", "Thin Width", ThinWidth.Text)
+        SaveSetting(THISAPP, "Printer Settings", "Thick Width", ThickWidth.Text)
+        SaveSetting(THISAPP, "Printer Settings", "Thin Width", ThinWidth.Text)
 
         CreateOffsetTable()
         End
