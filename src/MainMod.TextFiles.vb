@@ -226,7 +226,7 @@ done:
         Dim bPos As Boolean
 
         If bFtIn8ths Then
-            Call FtIn8ths(CDbl(Abs(Offset)), Ft, Inch, In8th, bPos)
+            Call FtIn8ths(Abs(Offset), Ft, Inch, In8th, bPos)
             If bPos Then
                 In8th_Sgn_Str = "+"
             Else : In8th_Sgn_Str = " "

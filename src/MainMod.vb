@@ -132,7 +132,7 @@ Partial Module MainMod
                 Continue For
             End If
             For i = First To Last Step IIf(Last < First, -1, 1)
-                nCurveObjs = CShort(nCurveObjs + 1)
+                nCurveObjs = nCurveObjs + 1
                 ReDim Preserve CurveObjs(nCurveObjs)
                 ReDim Preserve ContourIndex(nCurveObjs)
                 CurveObjs(nCurveObjs) = Ent
@@ -178,23 +178,23 @@ NoHost:
 
         'This subroutine decomposes a dimension given in decimal feet into feet and inches and eighths
 
-        xSign = CShort(Sign(x))
+        xSign = Sign(x)
         ' 0.0026041666... ft is 1/384 ft, which is 1/32 in or half a sixteenth. Because the steps
         ' below truncate, adding it rounds the result to the nearest sixteenth.
         d = Abs(x) + 0.0026041666666666665 'Correction to nearest 1/32nd inch
 
-        feet = CShort(Int(d))
+        feet = Int(d)
         d = d - feet
         d = 12 * d
-        inches = CShort(Int(d))
+        inches = Int(d)
         d = d - inches
         ' This counts whole sixteenths of an inch. Halving it gives eighths, and an odd count sets
         ' bPlus for the leftover sixteenth.
-        TotalEighths = CShort(Int(16 * d))
-        eighths = CShort(TotalEighths \ 2)
+        TotalEighths = Int(16 * d)
+        eighths = TotalEighths \ 2
         bPlus = (TotalEighths Mod 2 = 1)
 
-        feet = CShort((feet + 1.0E-03) * xSign)
+        feet = (feet + 1.0E-03) * xSign
 
     End Sub
     ''' <summary>
@@ -245,9 +245,7 @@ NoHost:
 
                         Select Case ConType
                             Case "Contours"
-                                With CType(ConParents(1), SWAdvMod.AMSEntity)
-                                    ConCoor = .EvalPlane
-                                End With
+                                ConCoor = ConParents(1).EvalPlane
                             Case "CvContours"
                                 '========================================================
                                 'Load Eval array with Z values
@@ -257,7 +255,7 @@ NoHost:
                                 Next i
 
                                 EvalCurve = VB6.CopyArray(qAux)
-                                EvalLine = (ConParents(1).EvalCurve(EvalCurve))
+                                EvalLine = ConParents(1).EvalCurve(EvalCurve)
 
                         End Select
 
@@ -328,8 +326,8 @@ NoHost:
                         End If
 
                         For i = START To finish Step Increment
-                            nPos = CShort(nPos + 1)
-                            ReDim Preserve q(CShort(nPos))
+                            nPos = nPos + 1
+                            ReDim Preserve q(nPos)
                             Select Case ConType
                                 Case "Contours"
                                     q(nPos) = ConCoor(1, ContourType) + (qMid + i * qSpacing) * Sign(ConCoor(2, ContourType))
@@ -342,8 +340,8 @@ NoHost:
                             ' ConSurfs grows in step with q, so ConSurfs(n) holds the parents of
                             ' the contour that produced q(n). Sort must keep the two in step.
                             If Not IsNothing(ConSurfs) Then
-                                ReDim Preserve ConSurfs(CShort(nPos))
-                                ConSurfs(CShort(nPos)) = ConParents
+                                ReDim Preserve ConSurfs(nPos)
+                                ConSurfs(nPos) = ConParents
                             End If
                         Next i
                     End If
@@ -398,7 +396,7 @@ NoHost:
         Del = 0
         For i = 2 To n
             If q(i) = q(i - 1) Then
-                Del = CShort(Del + 1)
+                Del = Del + 1
                 If Not IsNothing(ConSurfs) Then
                     ' The surviving entry becomes the union of both parent lists. It starts from
                     ' entry i and appends any of entry i-1's parents it does not already contain.
@@ -427,9 +425,9 @@ NoHost:
             ' value, so the merged ConSurfs(i) replaces it. Slots beyond the new n keep stale
             ' values.
             q(i - Del) = q(i)
-            If Not IsNothing(ConSurfs) Then ConSurfs(CShort(i - Del)) = ConSurfs(i)
+            If Not IsNothing(ConSurfs) Then ConSurfs(i - Del) = ConSurfs(i)
         Next i
-        n = CShort(n - Del)
+        n = n - Del
     End Sub
 
     ''' <summary>
