@@ -19,11 +19,11 @@ Partial Module MainMod
         On Error GoTo WriteError
         Dim RangeStr As String
         Dim FromCell As String
-        Dim AllOfItCell As String
+        Dim LastColLetter As String
         Dim r As Excel.Range
         Dim FirstRow As Short
         Dim LastRow As Short
-        Dim col1 As Integer
+        Dim lastcol As Integer
         ' Row layout: FirstRow holds stations and FirstRow + 1 the X-positions. Then come nYPos
         ' buttock rows, nCurveObjs curve height rows, nZPos waterline rows and nCurveObjs curve
         ' half-breadth rows. With 3 buttocks, 4 waterlines and 2 curves the table ends at row 6 +
@@ -42,15 +42,15 @@ Partial Module MainMod
         ' iCol0 = 1 and the result is AA. Only one- and two-letter columns are produced.
         iCol0 = Int((nXPos + 1) / 26)
         If iCol0 > 0 Then
-            AllOfItCell = Chr(Asc("A") - 1 + iCol0)
+            LastColLetter = Chr(Asc("A") - 1 + iCol0)
         Else
-            AllOfItCell = ""
+            LastColLetter = ""
         End If
-        AllOfItCell = AllOfItCell & Chr(Asc("B") - iCol0 * 26 + nXPos)
+        LastColLetter = LastColLetter & Chr(Asc("B") - iCol0 * 26 + nXPos)
         ' The whole table area is set to Text ("@") before anything is written, so strings such as
         ' "3.500" or feet-inch offsets stay as written instead of being converted to numbers or
         ' dates.
-        UpgradeSupport.ExcelGlobal_definst.Range("A1:" & AllOfItCell & FirstRow + 1 + nYPos + nZPos + 2 * nCurveObjs).NumberFormat = "@"
+        UpgradeSupport.ExcelGlobal_definst.Range("A1:" & LastColLetter & FirstRow + 1 + nYPos + nZPos + 2 * nCurveObjs).NumberFormat = "@"
         r = UpgradeSupport.ExcelGlobal_definst.Range("A1")
         r.HorizontalAlignment = Excel.XlHAlign.xlHAlignCenter
         r.Font.Size = 16
@@ -71,42 +71,42 @@ Partial Module MainMod
         r = Nothing
         ' Title rows are merged across the full table width so the centred text sits over every
         ' column.
-        UpgradeSupport.ExcelGlobal_definst.Range("A1:" & AllOfItCell & "1").Merge()
-        UpgradeSupport.ExcelGlobal_definst.Range("A2:" & AllOfItCell & "2").Merge()
-        UpgradeSupport.ExcelGlobal_definst.Range("A3:" & AllOfItCell & "3").Merge()
-        UpgradeSupport.ExcelGlobal_definst.Range("A4:" & AllOfItCell & "4").Merge()
-        Dim MarqueeStroke As Excel.Border
+        UpgradeSupport.ExcelGlobal_definst.Range("A1:" & LastColLetter & "1").Merge()
+        UpgradeSupport.ExcelGlobal_definst.Range("A2:" & LastColLetter & "2").Merge()
+        UpgradeSupport.ExcelGlobal_definst.Range("A3:" & LastColLetter & "3").Merge()
+        UpgradeSupport.ExcelGlobal_definst.Range("A4:" & LastColLetter & "4").Merge()
+        Dim Edge As Excel.Border
         For iCol2 = 1 To 3
             Select Case iCol2
                 Case 1
-                    RangeStr = "A" & FirstRow & ":" & AllOfItCell & FirstRow + 1
+                    RangeStr = "A" & FirstRow & ":" & LastColLetter & FirstRow + 1
                     VertTable = True
                 Case 2
-                    RangeStr = "A" & FirstRow + 2 & ":" & AllOfItCell & FirstRow + 1 + nYPos + nCurveObjs
+                    RangeStr = "A" & FirstRow + 2 & ":" & LastColLetter & FirstRow + 1 + nYPos + nCurveObjs
                     ' A block with no rows would give an end row above its start row, so its outer
                     ' box is skipped rather than drawn over neighbouring rows.
                     If nYPos + nCurveObjs > 0 Then VertTable = True Else VertTable = False
                 Case 3
-                    RangeStr = "A" & FirstRow + 1 + nYPos + nCurveObjs + 1 & ":" & AllOfItCell & FirstRow + 1 + nYPos + nZPos + 2 * nCurveObjs
+                    RangeStr = "A" & FirstRow + 1 + nYPos + nCurveObjs + 1 & ":" & LastColLetter & FirstRow + 1 + nYPos + nZPos + 2 * nCurveObjs
                     If nZPos + nCurveObjs > 0 Then VertTable = True Else VertTable = False
             End Select
             If VertTable Then
-                MarqueeStroke = UpgradeSupport.ExcelGlobal_definst.Range(RangeStr).Borders(Excel.XlBordersIndex.xlEdgeTop)
-                MarqueeStroke.LineStyle = Excel.XlLineStyle.xlContinuous
-                MarqueeStroke.Weight = Excel.XlBorderWeight.xlThin
-                MarqueeStroke = Nothing
-                MarqueeStroke = UpgradeSupport.ExcelGlobal_definst.Range(RangeStr).Borders(Excel.XlBordersIndex.xlEdgeBottom)
-                MarqueeStroke.LineStyle = Excel.XlLineStyle.xlContinuous
-                MarqueeStroke.Weight = Excel.XlBorderWeight.xlThin
-                MarqueeStroke = Nothing
-                MarqueeStroke = UpgradeSupport.ExcelGlobal_definst.Range(RangeStr).Borders(Excel.XlBordersIndex.xlEdgeLeft)
-                MarqueeStroke.LineStyle = Excel.XlLineStyle.xlContinuous
-                MarqueeStroke.Weight = Excel.XlBorderWeight.xlThin
-                MarqueeStroke = Nothing
-                MarqueeStroke = UpgradeSupport.ExcelGlobal_definst.Range(RangeStr).Borders(Excel.XlBordersIndex.xlEdgeRight)
-                MarqueeStroke.LineStyle = Excel.XlLineStyle.xlContinuous
-                MarqueeStroke.Weight = Excel.XlBorderWeight.xlThin
-                MarqueeStroke = Nothing
+                Edge = UpgradeSupport.ExcelGlobal_definst.Range(RangeStr).Borders(Excel.XlBordersIndex.xlEdgeTop)
+                Edge.LineStyle = Excel.XlLineStyle.xlContinuous
+                Edge.Weight = Excel.XlBorderWeight.xlThin
+                Edge = Nothing
+                Edge = UpgradeSupport.ExcelGlobal_definst.Range(RangeStr).Borders(Excel.XlBordersIndex.xlEdgeBottom)
+                Edge.LineStyle = Excel.XlLineStyle.xlContinuous
+                Edge.Weight = Excel.XlBorderWeight.xlThin
+                Edge = Nothing
+                Edge = UpgradeSupport.ExcelGlobal_definst.Range(RangeStr).Borders(Excel.XlBordersIndex.xlEdgeLeft)
+                Edge.LineStyle = Excel.XlLineStyle.xlContinuous
+                Edge.Weight = Excel.XlBorderWeight.xlThin
+                Edge = Nothing
+                Edge = UpgradeSupport.ExcelGlobal_definst.Range(RangeStr).Borders(Excel.XlBordersIndex.xlEdgeRight)
+                Edge.LineStyle = Excel.XlLineStyle.xlContinuous
+                Edge.Weight = Excel.XlBorderWeight.xlThin
+                Edge = Nothing
             End If
         Next iCol2
 
@@ -131,12 +131,12 @@ Partial Module MainMod
         r.Borders(Excel.XlBordersIndex.xlEdgeRight).Weight = Excel.XlBorderWeight.xlThin
         r = Nothing
         UpgradeSupport.ExcelGlobal_definst.Range("A" & FirstRow + 1 & ":B" & FirstRow + 1).Merge()
-        With UpgradeSupport.ExcelGlobal_definst.Range("C" & FirstRow & ":" & AllOfItCell & FirstRow + 1)
+        With UpgradeSupport.ExcelGlobal_definst.Range("C" & FirstRow & ":" & LastColLetter & FirstRow + 1)
             .Borders(Excel.XlBordersIndex.xlEdgeLeft).LineStyle = Excel.XlLineStyle.xlContinuous
             .Borders(Excel.XlBordersIndex.xlEdgeLeft).Weight = Excel.XlBorderWeight.xlThin
             ' With a single station the data area is only column C and has no inside vertical
             ' lines.
-            If AllOfItCell <> "C" Then
+            If LastColLetter <> "C" Then
                 .Borders(Excel.XlBordersIndex.xlInsideVertical).LineStyle = Excel.XlLineStyle.xlContinuous
                 .Borders(Excel.XlBordersIndex.xlInsideVertical).Weight = Excel.XlBorderWeight.xlHairline
             End If
@@ -164,12 +164,12 @@ Partial Module MainMod
                     .Borders(Excel.XlBordersIndex.xlInsideHorizontal).Weight = Excel.XlBorderWeight.xlHairline
                 End If
             End With
-            With UpgradeSupport.ExcelGlobal_definst.Range("C" & FirstRow + 2 & ":" & AllOfItCell & FirstRow + 1 + nYPos + nCurveObjs)
+            With UpgradeSupport.ExcelGlobal_definst.Range("C" & FirstRow + 2 & ":" & LastColLetter & FirstRow + 1 + nYPos + nCurveObjs)
                 If nYPos + nCurveObjs > 1 Then
                     .Borders(Excel.XlBordersIndex.xlInsideHorizontal).LineStyle = Excel.XlLineStyle.xlContinuous
                     .Borders(Excel.XlBordersIndex.xlInsideHorizontal).Weight = Excel.XlBorderWeight.xlHairline
                 End If
-                If AllOfItCell <> "C" Then
+                If LastColLetter <> "C" Then
                     .Borders(Excel.XlBordersIndex.xlInsideVertical).LineStyle = Excel.XlLineStyle.xlContinuous
                     .Borders(Excel.XlBordersIndex.xlInsideVertical).Weight = Excel.XlBorderWeight.xlHairline
                 End If
@@ -197,12 +197,12 @@ Partial Module MainMod
                 End If
             End With
 
-            With UpgradeSupport.ExcelGlobal_definst.Range("C" & FirstRow + 1 + nYPos + nCurveObjs + 1 & ":" & AllOfItCell & FirstRow + 1 + nYPos + nZPos + 2 * nCurveObjs)
+            With UpgradeSupport.ExcelGlobal_definst.Range("C" & FirstRow + 1 + nYPos + nCurveObjs + 1 & ":" & LastColLetter & FirstRow + 1 + nYPos + nZPos + 2 * nCurveObjs)
                 If nZPos + 2 * nCurveObjs > nCurveObjs + 1 Then
                     .Borders(Excel.XlBordersIndex.xlInsideHorizontal).LineStyle = Excel.XlLineStyle.xlContinuous
                     .Borders(Excel.XlBordersIndex.xlInsideHorizontal).Weight = Excel.XlBorderWeight.xlHairline
                 End If
-                If AllOfItCell <> "C" Then
+                If LastColLetter <> "C" Then
                     .Borders(Excel.XlBordersIndex.xlInsideVertical).LineStyle = Excel.XlLineStyle.xlContinuous
                     .Borders(Excel.XlBordersIndex.xlInsideVertical).Weight = Excel.XlBorderWeight.xlHairline
                 End If
@@ -234,15 +234,15 @@ Partial Module MainMod
         ' DecX only reverses the order in which stations are visited; the sheet column for each
         ' station is set by IncX below.
         firstcol = 1
-        col1 = nXPos
+        lastcol = nXPos
         ColStep = 1
         If OptionsDlg.DecX.Checked Then
             firstcol = nXPos
-            col1 = 1
+            lastcol = 1
             ColStep = -1
         End If
 
-        For iCol2 = firstcol To col1 Step ColStep ' column counter
+        For iCol2 = firstcol To lastcol Step ColStep ' column counter
             ' IncX keeps data station i in column i; otherwise the order is mirrored, so with
             ' nXPos = 5 station 1 lands in column 5 (sheet column G). The data arrays are always
             ' indexed by iCol2.
@@ -275,7 +275,7 @@ Partial Module MainMod
             r = Nothing
         Next iCol2
         ' Heights
-        For iCol2 = firstcol To col1 Step ColStep 'column counter
+        For iCol2 = firstcol To lastcol Step ColStep 'column counter
             If OptionsDlg.IncX.Checked Then
                 iCol = iCol2
             Else
@@ -319,7 +319,7 @@ Partial Module MainMod
             Next CalcNum
         Next iCol2
         ' Half breadths
-        For iCol2 = firstcol To col1 Step ColStep 'column iteration
+        For iCol2 = firstcol To lastcol Step ColStep 'column iteration
             If OptionsDlg.IncX.Checked Then
                 iCol = iCol2
             Else

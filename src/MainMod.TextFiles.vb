@@ -18,7 +18,7 @@ Partial Module MainMod
         Dim bColOpt As Boolean
         Dim bFirstCol As Boolean, nx1 As Short, nx2 As Short, inc As Short, iStrLen As Short
         Dim iPrintId As Short, nBuks As Short
-        Dim nLen1 As Short, str1 As String, nWLs As Double
+        Dim nLen1 As Short, str1 As String, StationNum As Double
 
         bColOpt = OptionsDlg._UnitsOpt_1.Checked
         For i = 1 To nYPos
@@ -70,8 +70,8 @@ Partial Module MainMod
         For i = nx1 To nx2 Step inc
             ' Station number is the distance from station 0 in station spacings, e.g. X = 30 with
             ' station 0 at 0 and spacing 10 gives 3.000.
-            nWLs = (XPos(i) - XStation0) / StationSpacing
-            iStrLen = Len(VB6.Format(nWLs, "##0.000"))
+            StationNum = (XPos(i) - XStation0) / StationSpacing
+            iStrLen = Len(VB6.Format(StationNum, "##0.000"))
             If iStrLen > nBuks Then nBuks = iStrLen
             k = Len(LTrim(OffsetString(XPos(i), bColOpt)))
             If k > nBuks Then nBuks = k
@@ -113,8 +113,8 @@ Partial Module MainMod
             PrintLine(iPrintId, New String("-", nLen1))
             Print(iPrintId, "| Stations" & Space(j - 8) & " |")
             For i = nx1 To nx2 Step inc
-                nWLs = (XPos(i) - XStation0) / StationSpacing
-                str1 = VB6.Format(nWLs, "##0.000")
+                StationNum = (XPos(i) - XStation0) / StationSpacing
+                str1 = VB6.Format(StationNum, "##0.000")
                 Print(iPrintId, Space(nBuks - Len(str1) + 1) & str1 & "|")
             Next i
             PrintLine(iPrintId, "")
@@ -172,8 +172,8 @@ Partial Module MainMod
             PrintLine(iPrintId, New String("-", nLen1))
             Print(iPrintId, "| Stations" & Space(j - 8) & " |")
             For i = nx1 To nx2 Step inc
-                nWLs = (XPos(i) - XStation0) / StationSpacing
-                str1 = VB6.Format(nWLs, "##0.000")
+                StationNum = (XPos(i) - XStation0) / StationSpacing
+                str1 = VB6.Format(StationNum, "##0.000")
                 Print(iPrintId, Space(nBuks - Len(str1) + 1) & str1 & "|")
             Next i
             PrintLine(iPrintId, "")
