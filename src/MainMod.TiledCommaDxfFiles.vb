@@ -9,7 +9,7 @@ Partial Module MainMod
     ''' to ix2. Every value must format no wider than its format string, because Space raises an
     ''' error on a negative count.
     ''' </summary>
-    Sub WriteStations(ByVal ifid As Short, ByVal MarginStr As String, ByVal ix1 As Short, ByVal ix2 As Short, ByVal StaFmt As String, ByVal ga As String, ByVal gb As String, ByVal bFtIn8ths As Boolean, ByVal Fmt As String)
+    Sub WriteStations(ByVal ifid As Short, ByVal MarginStr As String, ByVal ix1 As Short, ByVal ix2 As Short, ByVal StaFmt As String, ByVal PadBefore As String, ByVal PadAfter As String, ByVal bFtIn8ths As Boolean, ByVal Fmt As String)
 
         Dim bPos As Boolean
         Dim eighths As Short
@@ -29,7 +29,7 @@ Partial Module MainMod
             val = VB6.Format((XPos(i) - XStation0) / StationSpacing, StaFmt)
             ' Left padding to the format width right-aligns the numbers under the column headings.
             val = Space(Len(StaFmt) - Len(val)) + val
-            Print(ifid, ga + val + gb)
+            Print(ifid, PadBefore + val + PadAfter)
         Next i
         PrintLine(ifid)
         Print(ifid, MarginStr + "         X =    |")
@@ -71,10 +71,10 @@ Partial Module MainMod
 
     ''' <summary>
     ''' Writes one line of the table in two rows. The first row holds the offsets at stations ix1 to
-    ''' ix2. The second holds label fc followed by value c, or a blank margin when lc is False. Row
-    ''' label b and the fc column must fit in 16 characters.
+    ''' ix2. The second holds PosLabel followed by the value Pos, or a blank margin when bShowPos is
+    ''' False. RowLabel and the PosLabel column must fit in 16 characters.
     ''' </summary>
-    Sub WriteLine(ByVal ifid As Short, ByVal MarginStr As String, ByVal Fmt As String, ByVal fc As String, ByVal ix1 As Short, ByVal ix2 As Short, ByVal b As String, ByVal bCurves As Boolean, ByVal bHeights As Boolean, ByVal bFtIn8ths As Boolean, ByVal i As Short, ByVal nLenFmtStr As Short, ByVal lc As Boolean, ByVal c As Double)
+    Sub WriteLine(ByVal ifid As Short, ByVal MarginStr As String, ByVal Fmt As String, ByVal PosLabel As String, ByVal ix1 As Short, ByVal ix2 As Short, ByVal RowLabel As String, ByVal bCurves As Boolean, ByVal bHeights As Boolean, ByVal bFtIn8ths As Boolean, ByVal i As Short, ByVal nLenFmtStr As Short, ByVal bShowPos As Boolean, ByVal Pos As Double)
 
         Dim j As Short
         Dim k As Short
@@ -82,7 +82,7 @@ Partial Module MainMod
         Dim r As Double
         Dim lSp As String
         Dim s As String
-        Dim nLenFC As Short
+        Dim nLenLabel As Short
         Dim bPos As Boolean
         Dim eighths As Short
         Dim feet As Short
@@ -91,10 +91,10 @@ Partial Module MainMod
         Dim sPos As String
         Dim sNeg As String
         PrintLine(ifid, MarginStr + Space(16) + "|")
-        nLenFC = Len(fc + Fmt)
+        nLenLabel = Len(PosLabel + Fmt)
         lSp = ""
-        If nLenFC < 16 Then
-            lSp = Space(16 - nLenFC)
+        If nLenLabel < 16 Then
+            lSp = Space(16 - nLenLabel)
         End If
         lSp &= "|"
 
@@ -103,7 +103,7 @@ Partial Module MainMod
 
             Select Case k
                 Case 1
-                    Print(ifid, MarginStr & b & Space(16 - Len(b)) & "|")
+                    Print(ifid, MarginStr & RowLabel & Space(16 - Len(RowLabel)) & "|")
                     For j = ix1 To ix2 Step IIf(ix2 < ix1, -1, 1)
                         If bCurves Then
                             bDefined = Not CurveOffsetsEmpty(j, i)
@@ -172,26 +172,26 @@ Partial Module MainMod
                     PrintLine(ifid)
 
                 Case 2
-                    If lc Then
+                    If bShowPos Then
 
                         If bFtIn8ths Then
-                            FtIn8ths(System.Math.Abs(c), feet, inches, eighths, bPos)
+                            FtIn8ths(System.Math.Abs(Pos), feet, inches, eighths, bPos)
                             If bPos Then
                                 sPos = "+"
                             Else
                                 sPos = " "
                             End If
-                            If c < 0.0# Then
+                            If Pos < 0.0# Then
                                 sNeg = "-"
                             Else
                                 sNeg = " "
                             End If
                             s1 = sNeg & VB6.Format(feet, "##0")
-                            PrintLine(ifid, MarginStr & fc & Space(3 - Len(s1)) & s1 & " " & Space(2 - Len(CStr(inches))) & CStr(inches) & " " & CStr(eighths) & sPos + lSp)
+                            PrintLine(ifid, MarginStr & PosLabel & Space(3 - Len(s1)) & s1 & " " & Space(2 - Len(CStr(inches))) & CStr(inches) & " " & CStr(eighths) & sPos + lSp)
                         Else
-                            s = VB6.Format(c, Fmt)
+                            s = VB6.Format(Pos, Fmt)
                             s = Space(Len(Fmt) - Len(s)) + s
-                            PrintLine(ifid, MarginStr + fc + s + lSp)
+                            PrintLine(ifid, MarginStr + PosLabel + s + lSp)
                         End If
                     Else
                         PrintLine(ifid, MarginStr + Space(16) + "|")
